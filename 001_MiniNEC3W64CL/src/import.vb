@@ -194,11 +194,11 @@ Module import
 										If UBound(chopstr) = 5 Then
 											'real and imaginary in fields 4 and 5
 											.Sources(.NumSources).Magn = Math.Sqrt(convnum(chopstr(4)) ^ 2.0 + convnum(chopstr(5)) ^ 2.0)
-											.Sources(.NumSources).Phase = Math.Atan(convnum(chopstr(5)) / convnum(chopstr(4)))
+											.Sources(.NumSources).Phase = Math.Atan2(convnum(chopstr(5)), convnum(chopstr(4))) * 180 / Math.PI
 										Else
 											'real and imaginary in fields 5 and 6
 											.Sources(.NumSources).Magn = Math.Sqrt(convnum(chopstr(5)) ^ 2.0 + convnum(chopstr(6)) ^ 2.0)
-											.Sources(.NumSources).Phase = Math.Atan(convnum(chopstr(6)) / convnum(chopstr(5)))
+											.Sources(.NumSources).Phase = Math.Atan2(convnum(chopstr(6)), convnum(chopstr(5))) * 180 / Math.PI
 										End If
 										.NumSources += 1
 									End If 'wno check

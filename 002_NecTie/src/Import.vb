@@ -188,7 +188,7 @@ Module import
                 ' Sources need WireNo 1 or above. The stored percentage is turned back into a
                 ' segment number.
                 dummy = getseg(.PPosn, MyAntenna.Geom.Wires(.WireNo - 1).Nsegs).ToString("0000")
-                dummy = "EX  0" & WireNo2Tag(.WireNo).ToString(" 0000  ") & dummy & "  " & dummy & "  " & C2D(.Magn.ToString) & "  " + C2D(.Phase.ToString)
+                dummy = "EX  0" & WireNo2Tag(.WireNo).ToString(" 0000  ") & dummy & "  " & dummy & "  " & C2D((.Magn * Math.Cos(.Phase * Math.PI / 180)).ToString) & "  " + C2D((.Magn * Math.Sin(.Phase * Math.PI / 180)).ToString)
                 PrintLine(1, dummy)
             End With
         Next source
@@ -363,10 +363,10 @@ Module import
                                         ' 6. Example: 1 and 1 give a magnitude of 1.414.
                                         If UBound(temparray) = 5 Then
                                             .Sources(.NumSources).Magn = Math.Sqrt(Math.Pow(convnum(temparray(4)), 2) + Math.Pow(convnum(temparray(5)), 2))
-                                            .Sources(.NumSources).Phase = Math.Atan(convnum(temparray(5)) / convnum(temparray(4)))
+                                            .Sources(.NumSources).Phase = Math.Atan2(convnum(temparray(5)), convnum(temparray(4))) * 180 / Math.PI
                                         Else
                                             .Sources(.NumSources).Magn = Math.Sqrt(Math.Pow(convnum(temparray(5)), 2) + Math.Pow(convnum(temparray(6)), 2))
-                                            .Sources(.NumSources).Phase = Math.Atan(convnum(temparray(6)) / convnum(temparray(5)))
+                                            .Sources(.NumSources).Phase = Math.Atan2(convnum(temparray(6)), convnum(temparray(5))) * 180 / Math.PI
                                         End If
                                         .NumSources += 1
                                     End If
@@ -1371,6 +1371,8 @@ Module import
                                         Select Case temparray2(0).ToLower
                                             Case "pulse"
                                                 getWN_PPos(zattacher, ZFlag, dnowires, CInt(temparray2(1)), .PPosn, .WireNo)
+                                                .Resistance = CDbl(temparray2(2))
+                                                If UBound(temparray2) < 3 Then .Reactance = 0 Else .Reactance = CDbl(temparray2(3))
                                             Case Else
                                                 .WireNo = CInt(temparray2(1))
                                                 Select Case temparray2(2).ToLower

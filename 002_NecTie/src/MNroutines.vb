@@ -1,4 +1,11 @@
 Module MNroutines
+    ' Geometry that getPARRAY leaves for the solver: per wire (1..NW) the radius, direction cosines
+    ' and segment length; per pulse the connections of its two ends and its wire; the points.
+    Public RAD() As Double
+    Public XS() As Double, YS() As Double, ZS() As Double, SI() As Double
+    Public N_DSEG_A(,) As Integer
+    Public IS1() As Integer
+    Public X() As Double, Y() As Double, Z() As Double
     ''' <summary>
     ''' Returns the pulse number at ppos percent along wire wn, or -1 when there are no wires. wn
     ''' counts from 1, matching the N_DINT_A rows. The pulse table is rebuilt on every call.
@@ -54,18 +61,14 @@ exitme:
 
     ''' <summary>
     ''' Fills N_DINT_A rows 1..NW with the first (column 1) and last (column 2) pulse of each wire.
-    ''' The coordinate arrays built alongside never leave this routine.
+    ''' The arrays built alongside (radii, direction cosines, segment lengths, pulse connections
+    ''' N_DSEG_A, wire of each pulse IS1 and points X, Y, Z) are left in the module for the solver.
     ''' </summary>
-    Private Sub getPARRAY(ByVal mw() As ZALLERA.Wire, ByVal fsf As Integer, ByVal NW As Integer,
+    Public Sub getPARRAY(ByVal mw() As ZALLERA.Wire, ByVal fsf As Integer, ByVal NW As Integer,
                           ByRef N_DINT_A(,) As Integer)
-        Dim RAD() As Double
         Dim XXI() As Double, YYI() As Double, ZZI() As Double
         Dim MARK() As Integer
         Dim IPSEG(,) As Integer
-        Dim XS() As Double, YS() As Double, ZS() As Double, SI() As Double
-        Dim N_DSEG_A(,) As Integer
-        Dim IS1() As Integer
-        Dim X() As Double, Y() As Double, Z() As Double
         Dim nsp As Integer, JM As Integer, M As Integer
         Dim NS As Integer, JOLD As Integer
         Dim I As Integer, J As Integer

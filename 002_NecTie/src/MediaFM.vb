@@ -1,4 +1,3 @@
-Imports ZALLERA.MyAntenna
 Public Class MediaFM
     Private mymedia(1) As ZALLERA.Media
     Private curmedia As Integer = 0
@@ -7,18 +6,18 @@ Public Class MediaFM
 
         Me.DialogResult = Windows.Forms.DialogResult.OK
         'Press 1: Get information from GUI and place in rung
-        Env.NumMedia = mynummedia
+        MyAntenna.Env.NumMedia = mynummedia
         ' Copy the working list into the shared model; only the first mynummedia slots are filled.
-        ReDim Env.EMedia(mynummedia)
+        ReDim MyAntenna.Env.EMedia(mynummedia)
         For index As Integer = 1 To mynummedia
-            Env.EMedia(index - 1) = mymedia(index - 1)
+            MyAntenna.Env.EMedia(index - 1) = mymedia(index - 1)
         Next index
         ' Boundary type is stored as 1 for linear and 2 for circular, and Media_Load reads it back
         ' the same way.
         If LinearBoundaryRB.Checked = True Then
-            Env.BoundaryType = 1
+            MyAntenna.Env.BoundaryType = 1
         Else
-            Env.BoundaryType = 2
+            MyAntenna.Env.BoundaryType = 2
         End If
         Me.Close()
     End Sub
@@ -36,15 +35,15 @@ Public Class MediaFM
         ' Tab stops line up the seven tab-separated columns written by updatelist.
         MediaLB.CustomTabOffsets.AddRange((New Integer() {36, 76, 130, 168, 220, 240}))
         MediaLB.Items.Clear()
-        If Env.NumMedia <> 0 Then
-            If Env.BoundaryType = 1 Then LinearBoundaryRB.Checked = True Else CircularBoundaryRB.Checked = True
+        If MyAntenna.Env.NumMedia <> 0 Then
+            If MyAntenna.Env.BoundaryType = 1 Then LinearBoundaryRB.Checked = True Else CircularBoundaryRB.Checked = True
 
             'Update number of media
-            mynummedia = Env.NumMedia
+            mynummedia = MyAntenna.Env.NumMedia
             ' The working array is sized from the shared model's count.
             ReDim mymedia(mynummedia)
             For index As Integer = 1 To mynummedia
-                mymedia(index - 1) = Env.EMedia(index - 1)
+                mymedia(index - 1) = MyAntenna.Env.EMedia(index - 1)
             Next index
         Else
             ' First time in the place a default media
@@ -182,7 +181,6 @@ Public Class MediaFM
 
         ' Keep the spinner range in step with the new count; the new medium gets the same defaults
         ' as the first-time medium in Media_Load.
-        NumMediaNUD.Maximum = mynummedia
 
         ReDim Preserve mymedia(mynummedia)
         mymedia(mynummedia - 1).RDC = 13
