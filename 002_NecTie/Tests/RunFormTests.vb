@@ -1,0 +1,64 @@
+Imports System.IO
+Imports System.Reflection
+Imports System.Windows.Forms
+
+' The program keeps its antenna in module globals: one test at a time.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' Runs MiniNEC from its form as the buttons do: Begin, then Calculate on the Currents, Far Field
+''' and Near Field tabs, with each "Save ... to file" box ticked.
+''' </summary>
+Public Class RunFormTests
+
+    Private Shared Sub Press(ByVal f As Form, ByVal handler As String)
+        f.GetType().GetMethod(handler, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, {Nothing, EventArgs.Empty})
+    End Sub
+
+    <Fact>
+    Public Sub BeginCurrentsFarAndNearFieldsFillConsoleAndFiles()
+        mydecimal = "."
+        Dim deck As String = Path.GetTempFileName()
+        File.WriteAllText(deck, "GW 1 10 0 0 -0.25 0 0 0.25 0.001" & vbLf & "EX 0 1 5 0 1 0" & vbLf & "FR 0 1 0 0 299.792458 0" & vbLf)
+        Assert.True(parsefile(deck))
+        Dim cf As String = Path.GetTempFileName(), ff As String = Path.GetTempFileName(), nf As String = Path.GetTempFileName()
+        OutputToConsole = True
+        Dim f As MNrunFM = NecTie.My.MyProject.Forms.MNrunFM    ' the instance that MNio prints to
+        Try
+            f.Show()
+            Press(f, "BeginB_Click")
+            Assert.Contains("NO. OF PULSES: 9", f.ConsoleTB.Text)
+            f.COutputCB.Checked = True : f.CFileTB.Text = cf
+            Press(f, "CalcB_Click")
+            Dim z = Text.RegularExpressions.Regex.Match(f.ConsoleTB.Text, "IMPEDANCE = \(\s*(\S+) ,\s*(\S+)J\)")
+            Assert.InRange(Double.Parse(z.Groups(1).Value), 75, 92)
+            Assert.InRange(Double.Parse(z.Groups(2).Value), 35, 60)
+            Assert.Equal(10, File.ReadAllLines(cf).Length)
+            Assert.Equal(CDec(PWR_DSNG), f.FFPWRNUD.Value, 3)
+
+            f.ZAInitNUD.Value = 0 : f.ZAIncNUD.Value = 10 : f.ZANumNUD.Value = 19
+            f.AAInitNUD.Value = 0 : f.AAIncNUD.Value = 90 : f.AANumNUD.Value = 2
+            f.DBIRB.Checked = True
+            f.FFFileCB.Checked = True : f.FFFileTB.Text = ff
+            Press(f, "FFCalcB_Click")
+            Assert.Equal(38, NumFPoints)
+            Assert.InRange(getmax(Field).Total, 2.0, 2.3)
+            Assert.Equal(90.0, getmax(Field).Theta)
+            Assert.True(f.PatViewB.Enabled)
+            Assert.Contains("MAXIMUM GAIN", f.ConsoleTB.Text)
+            Assert.Equal(39, File.ReadAllLines(ff).Length)
+
+            f.EFieldRB.Checked = True
+            f.XCOInitNUD.Value = 0.1D : f.XCONumbNUD.Value = 1
+            f.YCOInitNUD.Value = 0 : f.YCONumbNUD.Value = 1
+            f.ZCOInitNUD.Value = 0 : f.ZCOIncrNUD.Value = 0.1D : f.ZCONumbNUD.Value = 3
+            f.NFFileCB.Checked = True : f.NFFileTB.Text = nf
+            Press(f, "NFCalcB_Click")
+            Assert.Contains("NEAR ELECTRIC FIELDS", f.ConsoleTB.Text)
+            Assert.Equal(4, File.ReadAllLines(nf).Length)
+        Finally
+            f.Close()
+            FileClose()
+        End Try
+    End Sub
+End Class
