@@ -247,6 +247,7 @@ Module MNsolver
         NFRequest(Efield, XIni, XInc, XNum, YIni, YInc, YNum, ZIni, ZInc, ZNum, Power, NFN)
         Dim SCL As Double = If(PWR_DSNG > 0, Math.Sqrt(Power / PWR_DSNG), 0)
         Dim D As Double = WLEN * 0.0001
+        Dim DX() As Double = {0, D, -D, 0, 0, 0, 0}, DY() As Double = {0, 0, 0, D, -D, 0, 0}, DZ() As Double = {0, 0, 0, 0, 0, D, -D}
         Dim FNUM As Integer = 0
         Dim IX As Integer, IY As Integer, IZ As Integer, L As Integer
         If NFN <> "" Then
@@ -259,24 +260,21 @@ Module MNsolver
             For IY = 0 To YNum - 1
                 For IZ = 0 To ZNum - 1
                     Dim PX As Double = XIni + IX * XInc, PY As Double = YIni + IY * YInc, PZ As Double = ZIni + IZ * ZInc
-                    Dim E(2) As Complex
-                    If Efield Then
-                        ' E = -j eta/(4 pi) (k F - grad Q / k)
-                        Dim F() As Complex = VPOT(PX, PY, PZ)
-                        Dim GQ() As Complex = {QPOT(PX + D, PY, PZ) - QPOT(PX - D, PY, PZ), QPOT(PX, PY + D, PZ) - QPOT(PX, PY - D, PZ),
-                                               QPOT(PX, PY, PZ + D) - QPOT(PX, PY, PZ - D)}
-                        For L = 0 To 2
-                            E(L) = -Complex.ImaginaryOne * ETA / (4 * Math.PI) * (K * F(L) - GQ(L) / (2 * D * K)) * SCL
-                        Next
-                    Else
-                        ' H = curl F / (4 pi)
-                        Dim FXP() As Complex = VPOT(PX + D, PY, PZ), FXM() As Complex = VPOT(PX - D, PY, PZ)
-                        Dim FYP() As Complex = VPOT(PX, PY + D, PZ), FYM() As Complex = VPOT(PX, PY - D, PZ)
-                        Dim FZP() As Complex = VPOT(PX, PY, PZ + D), FZM() As Complex = VPOT(PX, PY, PZ - D)
-                        E(0) = (FYP(2) - FYM(2) - FZP(1) + FZM(1)) * SCL / (8 * Math.PI * D)
-                        E(1) = (FZP(0) - FZM(0) - FXP(2) + FXM(2)) * SCL / (8 * Math.PI * D)
-                        E(2) = (FXP(1) - FXM(1) - FYP(0) + FYM(0)) * SCL / (8 * Math.PI * D)
-                    End If
+                    Dim E(2) As Complex, FS(6)() As Complex, QS(6) As Complex
+                    ' potentials at the point (0) and a step D either side of it along x, y and z (1 to 6)
+                    For L = 0 To 6
+                        POT(PX + DX(L), PY + DY(L), PZ + DZ(L), FS(L), QS(L))
+                    Next
+                    For L = 0 To 2
+                        If Efield Then
+                            ' E = -j eta/(4 pi) (k F - grad Q / k)
+                            E(L) = -Complex.ImaginaryOne * ETA / (4 * Math.PI) * (K * FS(0)(L) - (QS(2 * L + 1) - QS(2 * L + 2)) / (2 * D * K)) * SCL
+                        Else
+                            ' H = curl F / (4 pi)
+                            Dim L1 As Integer = (L + 1) Mod 3, L2 As Integer = (L + 2) Mod 3
+                            E(L) = (FS(2 * L1 + 1)(L2) - FS(2 * L1 + 2)(L2) - FS(2 * L2 + 1)(L1) + FS(2 * L2 + 2)(L1)) * SCL / (8 * Math.PI * D)
+                        End If
+                    Next
                     Dim ROW As String = FN(PX) & FN(PY) & FN(PZ)
                     For L = 0 To 2
                         ROW &= "  " & FE(E(L).Magnitude) & (E(L).Phase * 180 / Math.PI).ToString("0.00").PadLeft(8)
@@ -383,13 +381,15 @@ Module MNsolver
     End Function
 
     ''' <summary>
-    ''' Sum over pulses and images of current times direction times psi at a point (the vector
-    ''' potential over mu/(4 pi)), x, y and z.
+    ''' Potentials at a point from the pulses and their images: F, the sum of current times
+    ''' direction times psi over the half segments (the vector potential over mu/(4 pi)), x, y and
+    ''' z; Q, the sum over the segment charges of the current step over the length times psi.
     ''' </summary>
-    Private Function VPOT(ByVal OX As Double, ByVal OY As Double, ByVal OZ As Double) As Complex()
-        Dim F(2) As Complex
+    Private Sub POT(ByVal OX As Double, ByVal OY As Double, ByVal OZ As Double, ByRef F() As Complex, ByRef Q As Complex)
         Dim J As Integer, G As Integer, H As Integer
         Dim AX As Double, AY As Double, AZ As Double, CX As Double, CY As Double, CZ As Double
+        ReDim F(2)
+        Q = Complex.Zero
         For G = 1 To If(FSF = -1, -1, 1) Step -2
             For J = 1 To NP
                 PT(J, 0, G, CX, CY, CZ)
@@ -398,33 +398,14 @@ Module MNsolver
                     PT(J, H, G, AX, AY, AZ)
                     Dim SL As Double = Math.Sqrt((AX - CX) ^ 2 + (AY - CY) ^ 2 + (AZ - CZ) ^ 2)
                     If SL = 0 Then Continue For
-                    Dim P As Complex = G * CUR(J) * PSI(OX, OY, OZ, CX, CY, CZ, (AX + CX) / 2, (AY + CY) / 2, (AZ + CZ) / 2, HRAD(J, (H + 3) \ 2)) / SL
+                    Dim RH As Double = HRAD(J, (H + 3) \ 2), GI As Complex = G * CUR(J) / SL
+                    Dim P As Complex = GI * PSI(OX, OY, OZ, CX, CY, CZ, (AX + CX) / 2, (AY + CY) / 2, (AZ + CZ) / 2, RH)
                     F(0) += H * (AX - CX) * P : F(1) += H * (AY - CY) * P : F(2) += H * (AZ - CZ) * P
+                    Q += H * GI * PSI(OX, OY, OZ, AX, AY, AZ, CX, CY, CZ, RH)
                 Next
             Next
         Next
-        Return F
-    End Function
-
-    ' Sum over the segment charges (and images) of -(current step)/length times psi at a point.
-    Private Function QPOT(ByVal OX As Double, ByVal OY As Double, ByVal OZ As Double) As Complex
-        Dim Q As Complex = Complex.Zero
-        Dim J As Integer, G As Integer, H As Integer
-        Dim AX As Double, AY As Double, AZ As Double, CX As Double, CY As Double, CZ As Double
-        For G = 1 To If(FSF = -1, -1, 1) Step -2
-            For J = 1 To NP
-                PT(J, 0, G, CX, CY, CZ)
-                For H = -1 To 1 Step 2
-                    If (H = -1 And GRA(J)) Or (H = 1 And GRB(J)) Then Continue For
-                    PT(J, H, G, AX, AY, AZ)
-                    Dim SL As Double = Math.Sqrt((AX - CX) ^ 2 + (AY - CY) ^ 2 + (AZ - CZ) ^ 2)
-                    If SL = 0 Then Continue For
-                    Q += H * G * CUR(J) * PSI(OX, OY, OZ, AX, AY, AZ, CX, CY, CZ, HRAD(J, (H + 3) \ 2)) / SL
-                Next
-            Next
-        Next
-        Return Q
-    End Function
+    End Sub
 
     ''' <summary>
     ''' Radiation vector in direction (TH, PH), split into its theta (ET) and phi (EP) parts; over
