@@ -55,7 +55,7 @@ Public Class MainTests
     <Fact>
     Public Sub SweepAverageAndNearFields()
         Dim o = Run(DIPOLE & "FR 0 3 0 0 290 5" & vbLf & "RP 0 19 4 1001 0 0 10 90" & vbLf &
-                    "NE 0 1 1 5 0 0 0.5 0 0 0.1" & vbLf & "NH 0 1 1 2 0.1 0 0 0 0 0.1" & vbLf)
+                    "NE 0 1 1 5 0 0 0.5 0 0 0.1" & vbLf & "NE 0 1 1 1 10 0 0 0 0 0" & vbLf & "NH 0 1 1 1 10 0 0 0 0 0" & vbLf)
         Assert.Equal({"290.0000", "295.0000", "300.0000"}, Regex.Matches(o, "FREQUENCY \(MHZ\) = (\S+)").Cast(Of Match).Select(Function(m) m.Groups(1).Value))
         Dim z = Imps(o)
         Assert.True(z(0).Imaginary < z(1).Imaginary AndAlso z(1).Imaginary < z(2).Imaginary)
@@ -65,10 +65,12 @@ Public Class MainTests
         Assert.InRange(avg(0), 0.95, 1.05)
         Dim ne = o.Substring(o.IndexOf("NEAR ELECTRIC"))
         Assert.Equal(5, Regex.Matches(ne.Substring(0, ne.IndexOf("NEAR MAGNETIC")), "^\s+0\.0000\s+0\.0000\s+0\.[5-9]000 ", RegexOptions.Multiline).Count)
-        ' the magnetic field of a z-directed wire circles it: no z part
-        Dim nh = Regex.Match(o, "^\s+0\.1000\s+0\.0000\s+0\.0000\s+(\S+)\s+\S+\s+(\S+)\s+\S+\s+(\S+)", RegexOptions.Multiline)
-        Assert.Equal(0.0, Double.Parse(nh.Groups(3).Value))
-        Assert.True(Double.Parse(nh.Groups(2).Value) > 0)
+        ' ten wavelengths out the fields are a plane wave: E along z, H along y, E = eta H
+        Dim fz = Regex.Matches(o, "^\s+10\.0000\s+0\.0000\s+0\.0000\s+(\S+)\s+\S+\s+(\S+)\s+\S+\s+(\S+)\s+\S+\s+(\S+)", RegexOptions.Multiline)
+        Dim e = fz(0).Groups, h = fz(1).Groups
+        Assert.True(Double.Parse(e(3).Value) > 1000 * Double.Parse(e(1).Value))
+        Assert.True(Double.Parse(h(2).Value) > 1000 * Double.Parse(h(3).Value))
+        Assert.InRange(Double.Parse(e(4).Value) / Double.Parse(h(4).Value), 373, 380)
     End Sub
 
     <Fact>

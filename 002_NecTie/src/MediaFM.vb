@@ -181,6 +181,7 @@ Public Class MediaFM
 
         ' Keep the spinner range in step with the new count; the new medium gets the same defaults
         ' as the first-time medium in Media_Load.
+        NumMediaNUD.Maximum = mynummedia
 
         ReDim Preserve mymedia(mynummedia)
         mymedia(mynummedia - 1).RDC = 13
@@ -273,6 +274,7 @@ Public Class MediaFM
         curmedia = 0
         ' Need to reset the form fields
         NumMediaNUD.Value = 1
+        NumMediaNUD.Maximum = mynummedia
         RDCNUD.Value = mymedia(0).RDC
         CondNUD.Value = mymedia(0).Cond
         NumRadNUD.Value = mymedia(0).NumRad

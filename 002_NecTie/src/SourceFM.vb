@@ -158,6 +158,7 @@ Public Class SourceFM
             ' write the controls over the shifted entries.
             cursource = 0
             SNoNUD.Value = 1
+            SNoNUD.Maximum = mynumsources
             WireNoNUD.Value = mysource(0).WireNo
             PPosNUD.Value = mysource(0).PPosn
             MagNUD.Value = mysource(0).Magn

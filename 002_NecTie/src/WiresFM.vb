@@ -226,6 +226,7 @@ Public Class WiresFM
             ' controls into whichever wire has shifted into the old index.
             curwire = 0
             WireNoNUD.Value = 1
+            WireNoNUD.Maximum = mynumwires
             TagNUD.Value = mywires(0).Ntag
             SegsNUD.Value = mywires(0).Nsegs
             X1NUD.Value = CDec(mywires(0).X1)

@@ -430,6 +430,10 @@ Public Class loadsFM
             ReDim Preserve myloads(curload).SCoeffs(SDomOrderNUD.Value)
         End If
         myloads(curload).SOrder = SDomOrderNUD.Value
+        If curorder > myloads(curload).SOrder Then
+            curorder = myloads(curload).SOrder
+            Scoefflab.Text = String.Format("S^{0:#0}", curorder)
+        End If
         SOHSB.Maximum = maxsorder(myloads)
         Call updatelist()
     End Sub
