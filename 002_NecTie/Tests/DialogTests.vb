@@ -66,4 +66,20 @@ Public Class DialogTests
         Assert.Equal(2, l.SOHSB.Maximum)
         l.Close()
     End Sub
+    <Fact>
+    Public Sub DefineGroundKeepsMediaInEnv()
+        ThreeWireModel()
+        MyAntenna.Env.NumMedia = 0
+        Dim m As New MediaFM
+        m.Show()
+        m.InsB.PerformClick()
+        m.OK_Button.PerformClick()
+        Assert.Equal(2, MyAntenna.Env.NumMedia)
+        Assert.Equal(13.0, MyAntenna.Env.EMedia(1).RDC)
+        Dim r As New MediaFM
+        r.Show()
+        Assert.Equal(2D, r.NumMediaNUD.Maximum)
+        Assert.Equal(2, r.MediaLB.Items.Count)
+        r.Close()
+    End Sub
 End Class
