@@ -20,7 +20,9 @@ Module MNsolver
     Private SRCP() As Integer            ' pulse of each source
     Private CUR() As Complex             ' current on each pulse
     Private GRA() As Boolean, GRB() As Boolean    ' first / second half of the pulse is the ground image
-    Private GX() As Double, GW() As Double        ' Gauss-Legendre points and weights on (-1, 1)
+    ' Gauss-Legendre points and weights on (-1, 1)
+    Private ReadOnly GX() As Double = {-0.960289856497536, -0.796666477413627, -0.525532409916329, -0.18343464249565, 0.18343464249565, 0.525532409916329, 0.796666477413627, 0.960289856497536}
+    Private ReadOnly GW() As Double = {0.101228536290376, 0.222381034453374, 0.313706645877887, 0.362683783378362, 0.362683783378362, 0.313706645877887, 0.222381034453374, 0.101228536290376}
 
     ''' <summary>
     ''' Frequency, geometry and the pulses of the sources; prints wires, pulses, environment,
@@ -28,8 +30,6 @@ Module MNsolver
     ''' </summary>
     Sub mnmain()
         Dim I As Integer, J As Integer
-        GX = {-0.960289856497536, -0.796666477413627, -0.525532409916329, -0.18343464249565, 0.18343464249565, 0.525532409916329, 0.796666477413627, 0.960289856497536}
-        GW = {0.101228536290376, 0.222381034453374, 0.313706645877887, 0.362683783378362, 0.362683783378362, 0.313706645877887, 0.222381034453374, 0.101228536290376}
         With MyAntenna
             WLEN = CLIGHT / .FrequencyM
             K = 2 * Math.PI / WLEN
