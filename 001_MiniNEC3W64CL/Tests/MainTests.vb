@@ -111,6 +111,41 @@ Public Class MainTests
     End Sub
 
     <Fact>
+    Public Sub LoadPerMetreOnGroundPulse()
+        ' the monopole is half the dipole: its ground pulse carries half a pulse of wire
+        Dim dip = Imps(Run("GW 1 12 0 0 -0.25 0 0 0.25 0.001" & vbLf & "EX 0 1 6 0 1 0" & vbLf & "LD 2 1 0 0 100 0 0" & vbLf)).Single
+        Dim mono = Imps(Run("GW 1 6 0 0 0 0 0 0.25 0.001" & vbLf & "GN 1" & vbLf & "EX 0 1 1 0 1 0" & vbLf & "LD 2 1 0 0 100 0 0" & vbLf)).Single
+        Assert.InRange(mono.Real, dip.Real * 0.495, dip.Real * 0.505)
+    End Sub
+
+    <Fact>
+    Public Sub LoadPerMetreOnBendPulse()
+        ' 1000 ohm/m on the apex pulse of 0.025 m of wire is 25 ohm
+        Dim v = "GW 1 10 -0.1767767 0 -0.1767767 0 0 0 0.001" & vbLf & "GW 2 10 0 0 0 0.1767767 0 -0.1767767 0.001" & vbLf & "EX 0 2 1 0 1 0" & vbLf
+        Dim r = Imps(Run(v & "LD 0 2 1 1 25 0 0" & vbLf)).Single
+        Assert.InRange(Imps(Run(v & "LD 2 2 1 1 1000 0 0" & vbLf)).Single.Real, r.Real - 0.05, r.Real + 0.05)
+    End Sub
+
+    <Fact>
+    Public Sub RadialScreenEdgeAndTouchingRadials()
+        Dim mono = "GW 1 6 0 0 0 0 0 0.25 0.001" & vbLf & "EX 0 1 1 0 1 0" & vbLf & "RP 0 10 1 1000 0 0 10 0" & vbLf
+        Assert.NotEqual(Gain(Run(mono & "GN 0 16 0 0 5 0.001 0.25 0.001" & vbLf), 60, 0), Gain(Run(mono & "GN 0 16 0 0 5 0.001 100 0.001" & vbLf), 60, 0))
+        Assert.Equal(Gain(Run(mono & "GN 1" & vbLf), 60, 0), Gain(Run(mono & "GN 0 120 0 0 5 0.001 100 0.005" & vbLf), 60, 0))
+    End Sub
+
+    <Fact>
+    Public Sub AverageGainOverTheSampledDirections()
+        ' the horizontal cut of a dipole: its constant gain, about 1.64
+        Dim o = Run("GW 1 20 0 0 -0.25 0 0 0.25 0.001" & vbLf & "EX 0 1 10 0 1 0" & vbLf & "RP 0 1 36 1001 90 0 0 10" & vbLf)
+        Assert.InRange(Double.Parse(Regex.Match(o, "AVERAGE GAIN = (\S+)").Groups(1).Value), 1.6, 1.7)
+    End Sub
+
+    <Fact>
+    Public Sub EnvironmentColumnsKeepApart()
+        Assert.Matches("0\.0100 +10000000\.0000", Run(DIPOLE & "GN 0 16 0 0 5 0.01 10000000 0.001" & vbLf))
+    End Sub
+
+    <Fact>
     Public Sub ErrorsEndTheProgram()
         Dim o As String = "", e As String = ""
         Assert.Equal(1, Run("GW 1 10 0 0 -0.25 0 0 0.25" & vbLf, o, e))

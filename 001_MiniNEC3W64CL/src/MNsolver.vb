@@ -78,7 +78,7 @@ Module MNsolver
                 MNPrint("MEDIUM  REL. PERM.  COND (S/M)  BOUNDARY    HEIGHT   RADIALS  RADIAL RADIUS")
                 For I = 0 To .Env.NumMedia - 1
                     With .Env.EMedia(I)
-                        MNPrint((I + 1).ToString.PadLeft(6) & FN(.RDC) & FN(.Cond) & FN(.XorR) & FN(.Height) & .NumRad.ToString.PadLeft(8) & FN(.RadRad))
+                        MNPrint((I + 1).ToString.PadLeft(6) & FN(.RDC) & " " & FN(.Cond) & " " & FN(.XorR) & " " & FN(.Height) & " " & .NumRad.ToString.PadLeft(8) & " " & FN(.RadRad))
                     End With
                 Next
             End If
@@ -178,7 +178,7 @@ Module MNsolver
         Dim dBi As Boolean, RadDist As Double, Power As Double, AvgType As Integer, FFN As String = ""
         FFRequest(ZeIni, ZeInc, ZeNum, AzIni, AzInc, AzNum, dBi, RadDist, Power, AvgType, FFN)
         Dim IZ As Integer, IA As Integer, NF As Integer = 0
-        Dim ET As Complex, EP As Complex, GMAX As FieldPoint, AVG As Double = 0
+        Dim ET As Complex, EP As Complex, GMAX As FieldPoint, AVG As Double = 0, SA As Double = 0
         Dim SCL As Double = If(PWR_DSNG > 0, Math.Sqrt(Power / PWR_DSNG), 0)
         Dim FNUM As Integer = 0
         NumFPoints = 0
@@ -202,6 +202,10 @@ Module MNsolver
                 Dim ROW As String = TH.ToString("0.0").PadLeft(6) & PH.ToString("0.0").PadLeft(9)
                 Dim FP As FieldPoint
                 FP.Theta = TH : FP.Phi = PH
+                ' solid angle of the sample: trapezoid in zenith, so the first and last rows count half
+                Dim SW As Double = Math.Sin(TH * Math.PI / 180) * If(ZeNum > 1, ZeInc * Math.PI / 180 * If(IZ = 0 Or IZ = ZeNum - 1, 0.5, 1), Math.PI) *
+                                   If(AzNum > 1, AzInc * Math.PI / 180, 2 * Math.PI)
+                SA += SW
                 If FSF = -1 And TH > 90.0001 Then
                     FP.V = -999 : FP.H = -999 : FP.Total = -999
                     ROW &= "   (BELOW GROUND)"
@@ -211,9 +215,7 @@ Module MNsolver
                         Dim GF As Double = If(PWR_DSNG > 0, K * K * ETA / (8 * Math.PI * PWR_DSNG), 0)
                         Dim GV As Double = GF * ET.Magnitude ^ 2, GH As Double = GF * EP.Magnitude ^ 2
                         FP.V = DB(GV) : FP.H = DB(GH) : FP.Total = DB(GV + GH)
-                        ' solid angle of the sample: trapezoid in zenith, so the first and last rows count half
-                        AVG += (GV + GH) * Math.Sin(TH * Math.PI / 180) * If(ZeNum > 1, ZeInc * Math.PI / 180 * If(IZ = 0 Or IZ = ZeNum - 1, 0.5, 1), Math.PI) *
-                               If(AzNum > 1, AzInc * Math.PI / 180, 2 * Math.PI) / (4 * Math.PI)
+                        AVG += (GV + GH) * SW
                         ROW &= FP.V.ToString("0.00").PadLeft(14) & FP.H.ToString("0.00").PadLeft(14) & FP.Total.ToString("0.00").PadLeft(14)
                     Else
                         ' far field -j k eta / (4 pi r) e^(-jkr) times the radiation vector
@@ -232,6 +234,7 @@ Module MNsolver
         If dBi Then
             NumFPoints = NF
             MNPrint("MAXIMUM GAIN = " & GMAX.Total.ToString("0.00") & " DBI AT ZENITH " & GMAX.Theta.ToString("0.0") & " AZIMUTH " & GMAX.Phi.ToString("0.0"))
+            If SA > 0 Then AVG /= SA
             If AvgType <> 0 Then PUTLINE(FNUM, "AVERAGE GAIN = " & AVG.ToString("0.0000") & "  (" & DB(AVG).ToString("0.00") & " DB)")
         End If
         If FNUM <> 0 Then FileClose(FNUM)
@@ -466,16 +469,16 @@ Module MNsolver
                 HT = .Height
                 ' complex relative permittivity: eps - j sigma / (omega eps0), omega eps0 = k / eta
                 Dim EC As Complex = New Complex(.RDC, -.Cond * ETA / K)
-                If I = 0 And .NumRad > 0 Then
-                    ' radial screen in parallel with the ground's surface impedance
+                If I = 0 And .NumRad > 0 And Math.Sqrt(RX * RX + RY * RY) <= .XorR Then
+                    ' radial screen, out to XorR, in parallel with the ground's surface impedance;
+                    ' touching radials reflect as perfect ground
                     Dim RHO As Double = Math.Max(Math.Sqrt(RX * RX + RY * RY), .RadRad)
                     Dim SP As Double = 2 * Math.PI * RHO / .NumRad
+                    If SP <= 2 * Math.PI * .RadRad Then RV = 1 : RH = 1 : Return
                     Dim ZS As Complex = Complex.ImaginaryOne * ETA * K * SP / (2 * Math.PI) * Math.Log(SP / (2 * Math.PI * .RadRad))
                     Dim ZG As Complex = ETA / Complex.Sqrt(EC)
-                    If SP > 2 * Math.PI * .RadRad Then
-                        Dim ZP As Complex = ZG * ZS / (ZG + ZS)
-                        EC = (ETA / ZP) * (ETA / ZP)
-                    End If
+                    Dim ZP As Complex = ZG * ZS / (ZG + ZS)
+                    EC = (ETA / ZP) * (ETA / ZP)
                 End If
                 Dim SE As Double = Math.Cos(TH), CE2 As Double = Math.Sin(TH) ^ 2
                 Dim RT As Complex = Complex.Sqrt(EC - CE2)
@@ -498,9 +501,10 @@ Module MNsolver
     Private Function LoadZ(ByRef LD As Load, ByVal J As Integer) As Complex
         Dim W As Double = 2 * Math.PI * MyAntenna.FrequencyM * 1000000.0
         Dim JW As Complex = New Complex(0, W)
-        Dim AX As Double, AY As Double, AZ As Double, BX As Double, BY As Double, BZ As Double
-        PT(J, -1, 1, AX, AY, AZ) : PT(J, 1, 1, BX, BY, BZ)
-        Dim PL As Double = Math.Sqrt((BX - AX) ^ 2 + (BY - AY) ^ 2 + (BZ - AZ) ^ 2) / 2    ' pulse length
+        Dim AX As Double, AY As Double, AZ As Double, BX As Double, BY As Double, BZ As Double, CX As Double, CY As Double, CZ As Double
+        PT(J, -1, 1, AX, AY, AZ) : PT(J, 0, 1, CX, CY, CZ) : PT(J, 1, 1, BX, BY, BZ)
+        ' pulse length: its two half segments along the wire, less a half that is the ground image
+        Dim PL As Double = (If(GRA(J), 0, Math.Sqrt((CX - AX) ^ 2 + (CY - AY) ^ 2 + (CZ - AZ) ^ 2)) + If(GRB(J), 0, Math.Sqrt((BX - CX) ^ 2 + (BY - CY) ^ 2 + (BZ - CZ) ^ 2))) / 2
         Dim ZL As Complex = Complex.Zero, YL As Complex = Complex.Zero
         With LD
             Select Case .Ltype
