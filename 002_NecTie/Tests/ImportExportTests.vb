@@ -1,7 +1,7 @@
 Imports System.IO
 
 ''' <summary>
-''' Drives the NEC and ANT readers and the NEC writer through files, as the menu commands do.
+''' Drives the NEC, ANT, YW/YO and EZ readers and the NEC writer through files, as the menu commands do.
 ''' </summary>
 Public Class ImportExportTests
 
@@ -54,5 +54,85 @@ Public Class ImportExportTests
         Assert.Equal(25.0, MyAntenna.Loads(0).Reactance)
         Assert.Equal(60.0, MyAntenna.Loads(1).Resistance)
         Assert.Equal(0.0, MyAntenna.Loads(1).Reactance)
+    End Sub
+
+    <Fact>
+    Public Sub NecWithoutFrCardTakesDefaultFrequency()
+        mydecimal = "."
+        Dim f As New MNForm
+        Assert.True(parsefile(WriteTemp("GW 1 11 0 -0.25 0 0 0.25 0 0.001" & vbLf & "EX 0 1 6 0 1 0" & vbLf, ".nec")))
+        f.LoadValues()
+        Assert.Equal(299.792458D, f.FreqNUD.Value)
+        f.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub NecAndAntStartWithNoMedia()
+        mydecimal = "."
+        MyAntenna.Env.NumMedia = 1
+        Assert.True(parsefile(WriteTemp("GW 1 11 0 -0.25 1 0 0.25 1 0.001" & vbLf & "GE 1" & vbLf & "EX 0 1 6 0 1 0" & vbLf, ".nec")))
+        Assert.Equal(0, MyAntenna.Env.NumMedia)
+        MyAntenna.Env.NumMedia = 1
+        Assert.True(parseAntfile(WriteTemp("Vertical" & vbLf & "Perfect ground" & vbLf & "7.1 MHz" & vbLf & "1 wire, meters" & vbLf &
+                                           "10 0 0 0 0 0 10 0.004" & vbLf & "1 source" & vbLf & "wire 1 end1 1 0" & vbLf, ".ant")))
+        Assert.Equal(-1, MyAntenna.Env.FreeSpaceFlag)
+        Assert.Equal(0, MyAntenna.Env.NumMedia)
+    End Sub
+
+    <Fact>
+    Public Sub YwAndYagFilesGiveWiresSourceAndShortFrequency()
+        Assert.True(parseYWfile(WriteTemp("Yagi" & vbLf & "height 480" & vbLf & "50 MHz" & vbLf & "3 elements inches" & vbLf &
+                                          "        1.000 0.875 0.750" & vbLf & "0.0 72.0 60.0 80.0" & vbLf & "96.0 72.0 60.0 73.0" & vbLf &
+                                          "180.0 72.0 60.0 66.0" & vbLf, ".yw")))
+        Assert.Equal(50.0, MyAntenna.FrequencyM, 6)
+        Assert.Equal(15, MyAntenna.Geom.NoWires)
+        Assert.Equal(6, MyAntenna.Sources(0).WireNo)
+        Assert.Equal(1.8288, MyAntenna.Geom.Wires(5).X2, 4)
+        Assert.Equal(2.4384, MyAntenna.Geom.Wires(5).Y1, 4)
+        Assert.Equal(12.192, MyAntenna.Geom.Wires(5).Z1, 4)
+        Assert.Equal(0.0127, MyAntenna.Geom.Wires(5).Rad, 4)
+        Assert.True(parseYWfile(WriteTemp("Yagi" & vbLf & "aluminium" & vbLf & "14175000 Hz" & vbLf & "3 elements metres" & vbLf &
+                                          "SPACING 0.012 0.010" & vbLf & "0.000 0.160 0.345" & vbLf & "0.400 0.160 0.320" & vbLf &
+                                          "0.330 0.160 0.300" & vbLf, ".yag")))
+        Assert.Equal(14.175, MyAntenna.FrequencyM, 6)
+        Assert.Equal(9, MyAntenna.Geom.NoWires)
+        Assert.Equal(4, MyAntenna.Sources(0).WireNo)
+        Assert.Equal(0.73, MyAntenna.Geom.Wires(6).Y1, 4)
+        Assert.Equal(0.006, MyAntenna.Geom.Wires(6).Rad, 4)
+    End Sub
+
+    <Fact>
+    Public Sub EzGivesWiresSourceLoadAndMedium()
+        Dim b(339) As Byte  ' record 1 (general) and record 2 (medium, wire, source, load 1)
+        Dim put = Sub(o As Integer, v As Byte()) v.CopyTo(b, o)
+        put(2, BitConverter.GetBytes(1S)) : put(5, BitConverter.GetBytes(7.1F))          ' NM, FMHz
+        put(48, BitConverter.GetBytes(1S)) : put(50, BitConverter.GetBytes(1S)) : put(52, BitConverter.GetBytes(1S)) ' OldNW NSrc NL
+        b(54) = AscW("R") : put(63, BitConverter.GetBytes(1304S)) : b(117) = AscW("Z")  ' Gtype, Ck, LType
+        put(128, BitConverter.GetBytes(1))                                                ' NW
+        Dim f() As Single = {0.005, 13, 0, 0, 0, -5, 10, 0, 5, 10, 0.004}                 ' sigma eps coord ht, wire ends, dia
+        For k As Integer = 0 To 10 : put(170 + 4 * k, BitConverter.GetBytes(f(k))) : Next
+        put(216, BitConverter.GetBytes(21S)) : put(218, BitConverter.GetBytes(1S))       ' WSegs, SWNr
+        put(220, BitConverter.GetBytes(50.0F)) : put(224, BitConverter.GetBytes(1.0F)) : put(228, BitConverter.GetBytes(30.0F)) ' SWPct M Pdeg
+        put(233, BitConverter.GetBytes(1S)) : put(235, BitConverter.GetBytes(25.0F))     ' LWNr, LWPct
+        put(239, BitConverter.GetBytes(50.0F)) : put(243, BitConverter.GetBytes(-20.0F)) ' LZ
+        Dim fn As String = WriteTemp("", ".EZ")
+        File.WriteAllBytes(fn, b)
+        Assert.True(LoadEZ(fn))
+        Assert.Equal(7.1, MyAntenna.FrequencyM, 4)
+        Assert.Equal(1, MyAntenna.Geom.NoWires)
+        With MyAntenna.Geom.Wires(0)
+            Assert.Equal(21, .Nsegs)
+            Assert.Equal(-5.0, .Y1, 4)
+            Assert.Equal(0.002, .Rad, 5)
+        End With
+        Assert.Equal(1, MyAntenna.Sources(0).WireNo)
+        Assert.Equal(30.0, MyAntenna.Sources(0).Phase, 4)
+        Assert.Equal(1, MyAntenna.NumLoads)
+        Assert.Equal(4, MyAntenna.Loads(0).Ltype)
+        Assert.Equal(-20.0, MyAntenna.Loads(0).Reactance, 4)
+        Assert.Equal(-1, MyAntenna.Env.FreeSpaceFlag)
+        Assert.Equal(1, MyAntenna.Env.NumMedia)
+        Assert.Equal(13.0, MyAntenna.Env.EMedia(0).RDC, 4)
+        Assert.Equal(0.005, MyAntenna.Env.EMedia(0).Cond, 5)
     End Sub
 End Class

@@ -280,7 +280,7 @@ Module import
             ' + 1 slots, leaving one spare.
             ReDim .Comments(countcard(fn, "CM") + countcard(fn, "CE"))
             .NumComments = 0
-            .Env.FreeSpaceFlag = 1
+            .Env.FreeSpaceFlag = 1 : .Env.NumMedia = 0
             ReDim .Geom.Wires(countcard(fn, "GW"))
             .Geom.NoWires = 0
             .Geom.NoSegments = 0
@@ -664,7 +664,8 @@ Module import
             readk = LineInput(1) 'read freq record
             temparray2 = parsestring(readk)
             ' Lines before the frequency record are either "height value" or a material name. The
-            ' loop ends at the first line whose first token starts with 3 numeric characters.
+            ' loop ends at the first line whose first token's first 3 characters, or all of a
+            ' shorter token, are numeric.
             Do Until BeginsWithNum(temparray2(0), 3) 'assume it is either height or material
                 Select Case temparray2(0).ToLower
                     Case "height"
@@ -1517,7 +1518,7 @@ Module import
                 For i As Integer = 0 To NumberofExtraC - 1
                     .Comments(i) = ExtraC(i)
                 Next
-                .Env.FreeSpaceFlag = ZFlag
+                .Env.FreeSpaceFlag = ZFlag : .Env.NumMedia = 0
                 ' Mirrors each wire with no negative Y across the Y = 0 plane, unless the mirror
                 ' image already exists in either direction. A wire lying in the plane mirrors onto
                 ' itself and so is never copied.
@@ -1642,11 +1643,10 @@ Module import
 
 
     ''' <summary>
-    ''' Needs Stin to be at least tlen characters long. A shorter token makes Substring throw, which
-    ''' the callers' Try blocks turn into a failed import.
+    ''' Tests the first tlen characters of Stin, or the whole of a shorter token. Example: "50".
     ''' </summary>
     Private Function BeginsWithNum(ByVal Stin As String, ByVal tlen As Integer) As Boolean
-        Return IsNumeric(Stin.Substring(0, tlen))
+        Return IsNumeric(Left(Stin, tlen))
     End Function
 
     ''' <summary>

@@ -28,7 +28,8 @@ Public Class MNForm
         ' are reset.
         If MyAntenna.Geom.NoWires <> 0 Then
             ' FrequencyM must lie within FreqNUD's range of 0.01 to 20000, or NumericUpDown
-            ' throws.
+            ' throws. The 0 left by an import without a frequency takes the 299.792458 MHz default.
+            If MyAntenna.FrequencyM = 0 Then MyAntenna.FrequencyM = 299.792458
             FreqNUD.Value = MyAntenna.FrequencyM
             If MyAntenna.NumComments > 0 Then
                 CommentsTB.Text = MyAntenna.Comments(0)
