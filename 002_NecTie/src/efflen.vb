@@ -586,14 +586,13 @@ Module efflen
                     ReDim compno(etype)
                     ReDim maxlength(etype)
 
+                    ReDim Preserve ylevel(element - 1)
+                    Array.Sort(ylevel)
                     For i = 1 To element
                         maxlength(i) = ylevel(i - 1)
                     Next
 
                     st1 = 0 : st2 = 0
-
-                    ReDim Preserve ylevel(element - 1)
-                    Array.Sort(ylevel)
 
                     ' For each level, st1 is the wire with a free X1 end and st2 the wire with a
                     ' free X2 end. When they are equal, the element is a single wire.
@@ -609,7 +608,8 @@ Module efflen
                             End If
                         Next
                         If st1 = st2 Then
-                            compcl(i + 1, 1) = 39.37 * Abs(Abs(MyAntenna.Geom.Wires(st1 - 1).X1) - Abs(MyAntenna.Geom.Wires(st2 - 1).X2)) / 2
+                            compcl(i + 1, 1) = 39.37 * Abs(MyAntenna.Geom.Wires(st1 - 1).X2 - MyAntenna.Geom.Wires(st2 - 1).X1) / 2
+                            If st1 = driveel Then NOEL1 = i + 1
 
                             ' 78.74 = 2 x 39.37, so a radius in metres becomes a diameter in
                             ' inches.
@@ -858,14 +858,13 @@ Module efflen
                     ReDim maxlength(etype)
                     ReDim massegs(etype)
                     ReDim materialarray(etype)
+                    ReDim Preserve ylevel(element - 1)
+                    Array.Sort(ylevel)
                     For i = 1 To element
                         maxlength(i) = ylevel(i - 1)
                     Next
 
                     st1 = 0 : st2 = 0
-
-                    ReDim Preserve ylevel(element - 1)
-                    Array.Sort(ylevel)
 
                     LoadYagi = True
                     For i = 0 To element - 1
@@ -885,6 +884,7 @@ Module efflen
                             compcl(i + 1, 1) = 39.37 * Abs(MyAntenna.Geom.Wires(st1 - 1).X2 - MyAntenna.Geom.Wires(st2 - 1).X1) / 2
                             compcd(i + 1, 1) = 78.74 * MyAntenna.Geom.Wires(st1 - 1).Rad
                             compno(i + 1) = 1
+                            If st1 = driveel Then NOEL1 = i + 1
                             ' Segment counts of all wires in the element are summed. The material
                             ' comes only from the conductivity load of the first wire, st1.
                             massegs(i + 1) = MyAntenna.Geom.Wires(st1 - 1).Nsegs
@@ -944,8 +944,8 @@ Module efflen
             MyYagi.FREQ = MyAntenna.FrequencyM
             ReDim MyYagi.Elem(etype)
             Dim hf As Double
-            ' Positions are made relative to the first distinct Y found, which is the Y of wire 0,
-            ' so that element sits at EPosn 0.
+            ' Positions are made relative to the smallest Y, the rearmost element, so that element
+            ' sits at EPosn 0.
             hf = maxlength(1)
             For i = 1 To etype
                 maxlength(i) = maxlength(i) - hf
@@ -974,7 +974,7 @@ Module efflen
                         .P2 = 0
                     End With
                 Next j
-                ' NOEL1 is the 1-based element of the driven wire, found during the chain walk.
+                ' NOEL1 is the 1-based element of the driven wire, found level by level.
                 MyYagi.Elem(NOEL1 - 1).Edrv = 1
                 MsgBox("Geometry converted to monotaper before saving with " & CStr(etype.ToString("##0 Wires")))
             Else
