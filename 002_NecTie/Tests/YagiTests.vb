@@ -60,4 +60,18 @@ Public Class YagiTests
             Assert.Equal(want(j, 2), Val(f(6)))
         Next
     End Sub
+
+    <Fact>
+    Public Sub ExportYC6OfUnjoinedElementsFlagsTheDrivenOne()
+        mydecimal = "."
+        Dim fn As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".nec")
+        File.WriteAllText(fn, "CM t" & vbLf & "GW 1 21 0 -5.1 10 0 5.1 10 0.00635" & vbLf & "GW 2 21 -1.22 -5.35 10 -1.22 5.35 10 0.00635" & vbLf &
+                          "GW 3 21 1.83 -4.95 10 1.83 4.95 10 0.00635" & vbLf & "EX 0 1 11 0 1 0" & vbLf & "FR 0 1 0 0 14.175 0" & vbLf)
+        Assert.True(parsefile(fn))
+        initializeme()
+        WithBoxClosed(Sub() Assert.True(LoadYagi()))
+        SaveFile(fn)
+        Dim lines() As String = File.ReadAllLines(fn)
+        Assert.Equal({"0", "1", "0"}, lines.Skip(10).Take(3).Select(Function(l) l.Split(New Char() {" "c}, StringSplitOptions.RemoveEmptyEntries)(6)).ToArray)
+    End Sub
 End Class

@@ -994,9 +994,7 @@ Module efflen
                         .P2 = 0
                     End With
                 Next j
-                ' Without joined wires, the source's 1-based wire number is used directly as the
-                ' element number.
-                MyYagi.Elem(driveel - 1).Edrv = 1
+                MyYagi.Elem(NOEL1 - 1).Edrv = 1
             End If
             ' must set the Antenna total number of segments for Version 6.0 Yagi
             MyYagi.TotNumSegs = NumSegs(MyYagi)
