@@ -82,4 +82,21 @@ Public Class DialogTests
         Assert.Equal(2, r.MediaLB.Items.Count)
         r.Close()
     End Sub
+    <Fact>
+    Public Sub InsertedLoadKeepsItsOwnSCoeffs()
+        ThreeWireModel()
+        MyAntenna.NumLoads = 0
+        Dim l As New loadsFM
+        Dim leave As MethodInfo = GetType(loadsFM).GetMethod("NumNUD_Leave", BindingFlags.NonPublic Or BindingFlags.Instance)
+        l.Show()
+        l.InsB.PerformClick()
+        l.LoadTypeCB.SelectedIndex = 6
+        l.NumNUD.Value = 4 : leave.Invoke(l, {Nothing, EventArgs.Empty})
+        l.LoadNoNUD.Value = 2
+        l.LoadTypeCB.SelectedIndex = 6
+        l.NumNUD.Value = 6 : leave.Invoke(l, {Nothing, EventArgs.Empty})
+        l.OK_Button.PerformClick()
+        Assert.Equal(4.0, MyAntenna.Loads(0).SCoeffs(0).Numerator)
+        Assert.Equal(6.0, MyAntenna.Loads(1).SCoeffs(0).Numerator)
+    End Sub
 End Class

@@ -17,4 +17,13 @@ Public Class PolarPlotTests
         Assert.Equal(New Point(220, 220 + CInt(200 * 0.89 ^ 3)), pts(1))
         Assert.Equal(New Point(220, 220 - CInt(200 * 0.89 ^ 30)), pts(2))
     End Sub
+    <Fact>
+    Public Sub SinglePointPaintsWithoutCurve()
+        Dim pp As New NecTie.PolarPlot
+        ' A one-azimuth pattern gives the zenith-cut plot a single point.
+        pp.LoadPoints(New PointF() {New PointF(0, 90)})
+        Using bmp As New Bitmap(440, 440), g As Graphics = Graphics.FromImage(bmp)
+            pp.Paintme(g, 0, 0, 440, 440)
+        End Using
+    End Sub
 End Class

@@ -61,4 +61,27 @@ Public Class RunFormTests
             FileClose()
         End Try
     End Sub
+
+    <Fact>
+    Public Sub ViewPatternDrawsTheListedAngles()
+        ' Zenith 10 to 90 and azimuth 0 to 350, both in steps of 10: no zenith 0.
+        ReDim Field(323)
+        For i As Integer = 0 To 323
+            Field(i).Theta = 10 + 10 * (i \ 36) : Field(i).Phi = 10 * (i Mod 36)
+        Next
+        NumFPoints = 324 : currentTheta = 0 : currentPhi = 0
+        Dim g As genplot = NecTie.My.MyProject.Forms.genplot, shown As String = ""
+        Dim t As New Timer With {.Interval = 100}
+        AddHandler t.Tick, Sub()
+                               t.Stop() : shown = g.ThetaCB.SelectedItem & " " & g.PPlot1.Text : g.Close()
+                           End Sub
+        t.Start()
+        Try
+            Press(NecTie.My.MyProject.Forms.MNrunFM, "PatViewB_Click")
+        Finally
+            t.Stop()
+        End Try
+        Assert.Equal("10 Gain Vs Azimuth @ Zenith =10.0 Degs", shown)
+        Assert.Equal(36, PatternT.Length)
+    End Sub
 End Class

@@ -303,12 +303,14 @@ Public Class MNrunFM
 
         ' SelectedIndex 0 needs at least one item, so fld must not be empty.
         genplot.ThetaCB.SelectedIndex = 0
+        currentTheta = tvals(0)
 
         For i = 0 To UBound(pvals)
             genplot.PhiCB.Items.Add(pvals(i))
         Next
 
         genplot.PhiCB.SelectedIndex = 0
+        currentPhi = pvals(0)
 
         genplot.PPlot1.MajorDivRadial = 6
         genplot.PPlot1.MajorDivTheta = 12

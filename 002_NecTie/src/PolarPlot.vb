@@ -128,8 +128,8 @@ Partial Public Class PolarPlot
         ' Grid first, so the curve and labels are painted over it.
         Mydogrid(g)
 
-        'only plot the line data is the relevant points have been assigned
-        If GotPoints Then
+        'only plot the line when two or more points have been assigned (DrawCurve needs two)
+        If GotPoints AndAlso UBound(MyRawPoints) > 0 Then
             'scale the data points
             scalepoints()
             ' Points are rescaled on every paint so the curve follows the current plot size.

@@ -440,21 +440,16 @@ Public Class loadsFM
 
     Private Sub InsB_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles InsB.Click
         Dim i As Integer
-        Dim j As Integer
         ' The new load goes on the end as a copy of the current one. curload is unchanged, so the
         ' current load stays selected.
         mynumloads = mynumloads + 1
         LoadNoNUD.Maximum = mynumloads
         ReDim Preserve myloads(mynumloads)
         myloads(mynumloads - 1) = myloads(curload)                                          'When inserting a new load onto the end of a list simply copy all the settings from the current load 
-        If (myloads(mynumloads - 1).Ltype = -2) Then                                        'If this is an s domain load add or subtract , according to the SOrder, the useful coefficients to match the new  SOrder
-            i = myloads(mynumloads - 1).SOrder
-            ' The copy gets a coefficient array of SOrder+1 entries filled from the current load.
-            ReDim myloads(mynumloads - 1).SCoeffs(i)
-            For j = 0 To i
-                myloads(mynumloads - 1).SCoeffs(j) = myloads(curload).SCoeffs(j)
-            Next j
-        End If
+        i = myloads(mynumloads - 1).SOrder
+        ' Whatever its type, the copy gets its own coefficient array of SOrder+1 entries filled
+        ' from the current load, so the two loads never share coefficients.
+        ReDim Preserve myloads(mynumloads - 1).SCoeffs(i)
         Call updatelist()
     End Sub
 
