@@ -460,7 +460,8 @@ Module MNsolver
         Dim I As Integer, C As Double
         With MyAntenna.Env
             Dim RX As Double = CX + CZ * Math.Tan(TH) * Math.Cos(PH), RY As Double = CY + CZ * Math.Tan(TH) * Math.Sin(PH)
-            C = If(.BoundaryType = 1, RX, Math.Sqrt(RX * RX + RY * RY))
+            Dim RR As Double = Math.Sqrt(RX * RX + RY * RY)
+            C = If(.BoundaryType = 1, RX, RR)
             I = 0
             While I < .NumMedia - 1 AndAlso C > .EMedia(I).XorR
                 I += 1
@@ -469,10 +470,10 @@ Module MNsolver
                 HT = .Height
                 ' complex relative permittivity: eps - j sigma / (omega eps0), omega eps0 = k / eta
                 Dim EC As Complex = New Complex(.RDC, -.Cond * ETA / K)
-                If I = 0 And .NumRad > 0 And Math.Sqrt(RX * RX + RY * RY) <= .XorR Then
+                If I = 0 And .NumRad > 0 And RR <= .XorR Then
                     ' radial screen, out to XorR, in parallel with the ground's surface impedance;
                     ' touching radials reflect as perfect ground
-                    Dim RHO As Double = Math.Max(Math.Sqrt(RX * RX + RY * RY), .RadRad)
+                    Dim RHO As Double = Math.Max(RR, .RadRad)
                     Dim SP As Double = 2 * Math.PI * RHO / .NumRad
                     If SP <= 2 * Math.PI * .RadRad Then RV = 1 : RH = 1 : Return
                     Dim ZS As Complex = Complex.ImaginaryOne * ETA * K * SP / (2 * Math.PI) * Math.Log(SP / (2 * Math.PI * .RadRad))
