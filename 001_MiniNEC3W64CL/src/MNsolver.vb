@@ -99,7 +99,7 @@ Module MNsolver
             Next
             MNPrint("")
         End With
-        PWR_DSNG = 0
+        PWR_DSNG = 0 : NumFPoints = 0
     End Sub
 
     ''' <summary>

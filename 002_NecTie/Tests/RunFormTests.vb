@@ -15,12 +15,17 @@ Public Class RunFormTests
         f.GetType().GetMethod(handler, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, {Nothing, EventArgs.Empty})
     End Sub
 
-    <Fact>
-    Public Sub BeginCurrentsFarAndNearFieldsFillConsoleAndFiles()
+    ''' <summary>Imports a half-wave dipole deck, as Import Nec does.</summary>
+    Private Shared Sub ImportDipole()
         mydecimal = "."
         Dim deck As String = Path.GetTempFileName()
         File.WriteAllText(deck, "GW 1 10 0 0 -0.25 0 0 0.25 0.001" & vbLf & "EX 0 1 5 0 1 0" & vbLf & "FR 0 1 0 0 299.792458 0" & vbLf)
         Assert.True(parsefile(deck))
+    End Sub
+
+    <Fact>
+    Public Sub BeginCurrentsFarAndNearFieldsFillConsoleAndFiles()
+        ImportDipole()
         Dim cf As String = Path.GetTempFileName(), ff As String = Path.GetTempFileName(), nf As String = Path.GetTempFileName()
         OutputToConsole = True
         Dim f As MNrunFM = NecTie.My.MyProject.Forms.MNrunFM    ' the instance that MNio prints to
@@ -83,5 +88,29 @@ Public Class RunFormTests
         End Try
         Assert.Equal("10 Gain Vs Azimuth @ Zenith =10.0 Degs", shown)
         Assert.Equal(36, PatternT.Length)
+    End Sub
+
+    <Fact>
+    Public Sub ViewPatternAfterBeginAsksForAFarFieldFirst()
+        ImportDipole()
+        ReDim Field(0) : NumFPoints = 1    ' the field point left by the last window's far field
+        OutputToConsole = True
+        Dim f As MNrunFM = NecTie.My.MyProject.Forms.MNrunFM, shown As String = ""
+        Dim t As New Timer With {.Interval = 100}
+        AddHandler t.Tick, Sub()
+                               t.Stop()
+                               Dim b As Form = Application.OpenForms(Application.OpenForms.Count - 1)
+                               shown = b.GetType().Name : b.Close()
+                           End Sub
+        Try
+            f.Show()
+            Press(f, "BeginB_Click")
+            t.Start()
+            Press(f, "PatViewB_Click")
+        Finally
+            t.Stop() : f.Close()
+        End Try
+        Assert.Equal(0, NumFPoints)
+        Assert.Equal("MessageBoxForm", shown)
     End Sub
 End Class
