@@ -142,6 +142,7 @@ Partial Public Class PolarPlot
         mylabelsize = g.MeasureString(mylabel, mfont)
         'Draw label at top of the plot
         g.DrawString(mylabel, mfont, Brushes.Black, CentreX - mylabelsize.Width / 2, myarea.Top - 35)
+        mfont.Dispose()
 
     End Sub
     ''' <summary>
@@ -230,6 +231,8 @@ Partial Public Class PolarPlot
             g.DrawLine(gridcol, cpx, cpy, npx, npy)
 
         Next
+        gridcol.Dispose()
+        d3db.Dispose()
 
 
     End Sub
@@ -279,6 +282,7 @@ Partial Public Class PolarPlot
             g.DrawString(currtext, mfont, Brushes.Black, CentreX - myrad - mySize.Width / 2, CentreY)
 
         Next
+        mfont.Dispose()
 
     End Sub
     ''' <summary>
@@ -318,6 +322,7 @@ Partial Public Class PolarPlot
             g.DrawString(mystring, mfont, Brushes.Black, CSng(CInt(mypx - mySize.Width / 2)), CSng(CInt(mypy - mySize.Height / 2)))
 
         Next
+        mfont.Dispose()
 
     End Sub
 End Class

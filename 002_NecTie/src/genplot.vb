@@ -62,6 +62,8 @@ Public Class genplot
         Size = g.MeasureString(MyLine, MyFont2)
         g.DrawString(MyLine, MyFont2, Brushes.Black, PlotArea.Left + (PlotArea.Width / 2) - (Size.Width / 2), ypos)
         ypos = ypos + Size.Height + 1
+        MyFont.Dispose()
+        MyFont2.Dispose()
     End Sub
 
     Private Sub genplot_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
@@ -154,6 +156,8 @@ Public Class genplot
         txtsize = g.MeasureString(MyLine, MyFont2)
         g.DrawString(MyLine, MyFont2, Brushes.Black, leftedge + (mywidth / 2) - (txtsize.Width / 2), ypos)
         ypos = ypos + txtsize.Height + 1
+        MyFont.Dispose()
+        MyFont2.Dispose()
     End Sub
 
     Private Sub CopyToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CopyToolStripMenuItem.Click
@@ -191,8 +195,12 @@ Public Class genplot
         Size = g.MeasureString(MyLine, MyFont2)
         g.DrawString(MyLine, MyFont2, Brushes.Black, (newimage.Width / 2) - (Size.Width / 2), ypos)
         ypos = ypos + Size.Height + 1
+        g.Dispose()
+        MyFont.Dispose()
+        MyFont2.Dispose()
 
-        ' Passing True keeps the image on the clipboard after the application exits.
+        ' Passing True keeps the image on the clipboard after the application exits; the
+        ' clipboard holds the bitmap, so it is not disposed here.
         Clipboard.SetDataObject(newimage, True)
     End Sub
 
