@@ -68,6 +68,26 @@ Public Class RunFormTests
     End Sub
 
     <Fact>
+    Public Sub BeginPutsASourceOnAOneSegmentTipOnItsOwnPulse()
+        ' Wire 2, one segment, has a free start and its end on wire 1's start: its only pulse is 9.
+        mydecimal = "."
+        Dim deck As String = Path.GetTempFileName()
+        File.WriteAllText(deck, "GW 1 9 0 0 -0.2 0 0 0.25 0.001" & vbLf & "GW 2 1 0 0 -0.25 0 0 -0.2 0.001" & vbLf &
+                          "EX 0 2 1 0 1 0" & vbLf & "FR 0 1 0 0 299.792458 0" & vbLf)
+        Assert.True(parsefile(deck))
+        OutputToConsole = True
+        Dim f As MNrunFM = NecTie.My.MyProject.Forms.MNrunFM
+        Try
+            f.Show()
+            Press(f, "BeginB_Click")
+            Assert.Contains("0 TO 9", f.ConsoleTB.Text)
+            Assert.Contains("PULSE 9   VOLTAGE", f.ConsoleTB.Text)
+        Finally
+            f.Close()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ViewPatternDrawsTheListedAngles()
         ' Zenith 10 to 90 and azimuth 0 to 350, both in steps of 10: no zenith 0.
         ReDim Field(323)

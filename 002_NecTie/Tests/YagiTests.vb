@@ -43,6 +43,29 @@ Public Class YagiTests
         Next
     End Sub
 
+    ' n elements at Y = 0.5 j, each of two joined halves of 5 - 0.1 j m meeting at the centre.
+    <Theory>
+    <InlineData(3)>
+    <InlineData(11)>
+    Public Sub ExportAndConvertKeepTheFullLengthOfTwoHalves(ByVal n As Integer)
+        mydecimal = "."
+        Dim fn As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".nec"), deck As String = "CM t" & vbLf
+        For j As Integer = 0 To n - 1
+            deck &= "GW " & (2 * j + 1) & " 5 " & Str(0.1 * j - 5) & Str(0.5 * j) & " 10 0" & Str(0.5 * j) & " 10 0.005" & vbLf &
+                    "GW " & (2 * j + 2) & " 5 0" & Str(0.5 * j) & " 10" & Str(5 - 0.1 * j) & Str(0.5 * j) & " 10 0.005" & vbLf
+        Next
+        File.WriteAllText(fn, deck & "EX 0 1 5 0 1 0" & vbLf & "FR 0 1 0 0 14.175 0" & vbLf)
+        Assert.True(parsefile(fn))
+        initializeme()
+        WithBoxClosed(Sub() Assert.True(LoadYagi()))
+        WithBoxClosed(AddressOf ConvertToMonotaper)
+        Assert.Equal(n, MyAntenna.Geom.NoWires)
+        For j As Integer = 0 To n - 1
+            Assert.Equal(10 - 0.2 * j, MyYagi.Elem(j).ELength, 4)
+            Assert.Equal(10 - 0.2 * j, MyAntenna.Geom.Wires(j).X2 - MyAntenna.Geom.Wires(j).X1, 4)
+        Next
+    End Sub
+
     <Fact>
     Public Sub ExportYC6WritesEachElementsLengthPositionAndDrive()
         LoadYagiDeck()

@@ -19,9 +19,11 @@ Module MNroutines
         If NW = 0 Then GoTo exitme
         Call getPARRAY(mw, fsf, NW, N_DINT_A)
         ' A wire with one pulse, or whose last-pulse entry is 0, always maps to its first-pulse
-        ' entry, whatever ppos is.
+        ' entry, whatever ppos is; a lone segment whose first-pulse entry is 0 maps to its last.
         If N_DINT_A(wn, 2) = 0 Or N_DINT_A(wn, 2) - N_DINT_A(wn, 1) = 0 Then
             PNUM = N_DINT_A(wn, 1)
+        ElseIf N_DINT_A(wn, 1) = 0 Then
+            PNUM = N_DINT_A(wn, 2)
         Else
             ' Interpolates linearly between the first and last pulse and rounds with CInt. For
             ' example, pulses 5..15 at ppos 50 give 5 + CInt(500/100) = 10.

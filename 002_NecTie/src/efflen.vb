@@ -165,7 +165,7 @@ Module efflen
         Dim COMPDIA(), COMPARR(), MATERIAL() As Double
         Dim COMPL, COMPSI, AM, AL, AH, BM, BH, BHH, AN, BN9, BN10, BL1, BHH1, BL2, BHH2, CA, CH, B, CAB, BSI, DIAFUN As Double
         Dim k As Integer
-        ReDim COMPDIA(NUMEL), COMPARR(NUMEL), MATERIAL(10)
+        ReDim COMPDIA(NUMEL), COMPARR(NUMEL), MATERIAL(Max(NUMEL, 10))
         ' code translated FROM 'efflen.BAS' an arbitrary element isn't central loaded with
         'specifie values of central loading
         'from effective length for uniform current and end charges Kraus 8.20P307
@@ -649,14 +649,15 @@ Module efflen
 
                             ' The chain is taken as symmetric about its middle, so only the outer
                             ' half is kept: compno = ceiling(nrows / 2) components, with component
-                            ' 1 at the centre. The centre piece spans both halves, so its length
-                            ' is halved. Example: wires -3..-2, -2..2 and 2..3 m give xarr -3, -2,
-                            ' 2, 3, compno 2, component 2 = 39.37 in and component 1 = 78.74 in.
+                            ' 1 at the centre. With an odd count the centre piece spans both
+                            ' halves, so its length is halved. Example: wires -3..-2, -2..2 and
+                            ' 2..3 m give xarr -3, -2, 2, 3, compno 2, component 2 = 39.37 in and
+                            ' component 1 = 78.74 in.
                             compno(i + 1) = Math.Ceiling(nrows / 2)
 
                             For j = 0 To compno(i + 1) - 1
                                 seg = compno(i + 1) - j
-                                If seg = 1 Then
+                                If seg = 1 And nrows Mod 2 = 1 Then
                                     compcl(i + 1, seg) = 39.37 * Abs(xarr(j + 1 - 1) - xarr(j + 1)) / 2
                                 Else
                                     compcl(i + 1, seg) = 39.37 * Abs(xarr(j + 1 - 1) - xarr(j + 1))
@@ -926,7 +927,7 @@ Module efflen
 
                             For j = 0 To compno(i + 1) - 1
                                 seg = compno(i + 1) - j
-                                If seg = 1 Then
+                                If seg = 1 And nrows Mod 2 = 1 Then
                                     compcl(i + 1, seg) = 39.37 * Abs(xarr(j + 1 - 1) - xarr(j + 1)) / 2
                                 Else
                                     compcl(i + 1, seg) = 39.37 * Abs(xarr(j + 1 - 1) - xarr(j + 1))
