@@ -104,10 +104,10 @@ Module algebra
             Select Case stin(j)
                 Case "+"c, "-"c
                     ' Integer used as a Boolean: true at every position after the first. A sign
-                    ' right after e or E stays attached so an exponent like 1.5e-3 remains one
-                    ' token.
+                    ' right after the e or E of a number stays attached so an exponent like 1.5e-3
+                    ' remains one token; after a name ending in e, as in phase-1, it is an operator.
                     If j Then
-                        If stin(j - 1) = "e"c Or stin(j - 1) = "E"c Then
+                        If Text.RegularExpressions.Regex.IsMatch(stin.Substring(0, j), "(^|[^\w.])[\d.]+[eE]$") Then
                             temp = temp & stin(j)
                         Else
                             temp = temp & " " & stin(j) & " "
@@ -162,11 +162,12 @@ Module algebra
             Case 0
                 'line is a comment
                 Return ""
-            ' A comment character in the very last position is not treated as a comment, so a
-            ' trailing unit like 10' survives.
+            ' An apostrophe in the very last position is not treated as a comment, so a trailing
+            ' unit like 10' survives; any other comment character there ends the text.
             Case Len(stin) - 1
                 'last symbol
-                Return stin
+                If stin(j) = "'"c Then Return stin
+                Return stin.Substring(0, j)
             Case Else
                 ' An apostrophe right after a digit is the feet unit, as in 10', so search again
                 ' with only ; { ! as comment characters.
@@ -204,11 +205,12 @@ Module algebra
                 'last symbol
                 Return ""
             Case Else
-                ' This is the feet apostrophe, not a comment, so there is no comment text.
+                ' This is the feet apostrophe, not a comment: as in StripComment, the comment
+                ' text, if any, follows the first ; { or !.
                 If stin(j) = "'"c Then
                     If IsNumeric(stin(j - 1)) Then
-                        Return ""
-
+                        j = stin.IndexOfAny(";{!".ToCharArray)
+                        Return If(j = -1 Or j = Len(stin) - 1, "", stin.Substring(j + 1))
                     End If
                 End If
                 SComment = stin.Substring(j + 1)
@@ -238,7 +240,8 @@ Module algebra
                 Return ""
             Case Len(stin) - 1
                 'last symbol
-                Return stin
+                If stin(j) = "'"c Then Return stin
+                Return stin.Substring(0, j)
             Case Else
                 SComment = stin.Substring(0, j)
                 Return SComment
@@ -645,6 +648,8 @@ Module algebra
         idx = FindIdx(tarray, "^")
         While Not idx = -1
             If idx > 0 And idx < UBound(tarray) Then
+                ' A sign right after the operator belongs to its operand: 2^-1 is 2^(-1).
+                If IsOp(tarray(idx + 1)) Then ReplaceParams(tarray, idx + 1, idx + 2, tarray(idx + 1) & tarray(idx + 2))
                 tval = convnum(tarray(idx - 1)) ^ convnum(tarray(idx + 1))
                 tvar = "_S" & numsysvars.ToString
                 AddSVar(tvar, tval)
@@ -658,6 +663,7 @@ Module algebra
         idx = FindIdx(tarray, "/", "*")
         While Not idx = -1
             If idx > 0 And idx < UBound(tarray) Then
+                If IsOp(tarray(idx + 1)) Then ReplaceParams(tarray, idx + 1, idx + 2, tarray(idx + 1) & tarray(idx + 2))
                 If tarray(idx) = "/" Then
                     tval = convnum(tarray(idx - 1)) / convnum(tarray(idx + 1))
                 Else
@@ -694,6 +700,7 @@ Module algebra
                 End If
             Else
                 If idx > 0 And idx < UBound(tarray) Then
+                    If IsOp(tarray(idx + 1)) Then ReplaceParams(tarray, idx + 1, idx + 2, tarray(idx + 1) & tarray(idx + 2))
                     If tarray(idx) = "+" Then
                         tval = convnum(tarray(idx - 1)) + convnum(tarray(idx + 1))
                     Else
@@ -739,6 +746,7 @@ Module algebra
                 temps = temps.Substring(0, pidx) & " " & reducestr(temps.Substring(pidx + 1, tidx - pidx - 1)) & " " & temps.Substring(tidx + 1)
             End If
         End While
+        If temps.Contains("(") Then RaiseError("Unmatched Brackets")
         tstring = reducestr(temps)
         Return convnum(tstring)
     End Function

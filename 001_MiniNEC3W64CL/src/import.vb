@@ -28,9 +28,8 @@ Module import
 				While Not EOF(1)
 					temps = LineInput(1)
 					If Len(temps) > 1 Then
-						' The match is case-sensitive on the raw line, so the sizes derived from
-						' this count only uppercase cards, while parsefile accepts any case.
-						If temps.Substring(0, 2) = cardtype Then
+						' Any case matches, as parsefile accepts card names in any case.
+						If temps.Substring(0, 2).ToUpper = cardtype Then
 							count += 1
 						End If
 					End If
@@ -120,11 +119,11 @@ Module import
 									Case -1
 										.Env.FreeSpaceFlag = 1
 										.Env.NumMedia = 0
-									Case 0
+									Case 0, 2
 										.Env.FreeSpaceFlag = -1
 										.Env.NumMedia = 1
 										' This allocates indices 0 and 1. GD writes index 1, so it
-										' relies on a preceding GN 0 card.
+										' relies on a preceding GN 0 or GN 2 (finite ground) card.
 										ReDim MyAntenna.Env.EMedia(1) 'only use first for first pass
 										.Env.EMedia(0).NumRad = CInt(chopstr(2))
 										.Env.EMedia(0).RDC = convnum(chopstr(5))
@@ -180,15 +179,17 @@ Module import
 									MyAntenna.Geom.NoSegments += .Nsegs
 								End With
 							Case "EX"
-								' Only type 0 excitations are imported. A tag that matches no wire
-								' is dropped silently.
+								' Only type 0 excitations are imported. With tag 0 the segment number
+								' is absolute; a tag that matches no wire is dropped silently.
 								If CInt(chopstr(1)) = 0 Then
 									Dim wno As Integer = Tag2Idx(.Geom.Wires, CInt(chopstr(2)))
+									Dim exseg As Integer = CInt(chopstr(3))
+									If wno = -1 Then wno = Seg2Idx(.Geom.Wires, exseg)
 									If wno >= 0 Then
 										' The wire number is stored 1-based, so 0 is free to mean
 										' no particular wire.
 										.Sources(.NumSources).WireNo = wno + 1
-										.Sources(.NumSources).PPosn = getpposn(CInt(chopstr(3)), .Geom.Wires(wno).Nsegs, True)
+										.Sources(.NumSources).PPosn = getpposn(exseg, .Geom.Wires(wno).Nsegs, True)
 										' A UBound of 5 means six fields, with the real part in
 										' field 4; longer cards shift both parts one field right.
 										If UBound(chopstr) = 5 Then
@@ -220,10 +221,12 @@ Module import
 									.Loads(.NumLoads).WireNo = wirno + 1
 								End If
 								If CInt(chopstr(3)) <> 0 Then
-									' A nonzero segment with tag 0 or an unknown tag indexes
-									' Wires(-1) or Wires(-2). That raises, and the catch below
-									' aborts the import.
-									.Loads(.NumLoads).PPosn = getpposn(CInt(chopstr(3)), .Geom.Wires(wirno).Nsegs, True)
+									' With tag 0 the segment number is absolute. A nonzero segment
+									' with an unknown tag indexes Wires(-2). That raises, and the
+									' catch below aborts the import.
+									Dim ldseg As Integer = CInt(chopstr(3))
+									If wirno = -1 Then wirno = Seg2Idx(.Geom.Wires, ldseg) : .Loads(.NumLoads).WireNo = wirno + 1
+									.Loads(.NumLoads).PPosn = getpposn(ldseg, .Geom.Wires(wirno).Nsegs, True)
 								Else
 									.Loads(.NumLoads).PPosn = 0
 								End If
@@ -544,6 +547,18 @@ Module import
 		Else
 			g = -1
 		End If
+		Return g
+	End Function
+	''' <summary>
+	''' Returns the index of the wire that holds absolute segment seg, counting through the wires
+	''' in order, and makes seg the segment's number on that wire. Past the last wire it raises.
+	''' </summary>
+	Private Function Seg2Idx(ByRef myw() As Wire, ByRef seg As Integer) As Integer
+		Dim g As Integer = 0
+		While seg > myw(g).Nsegs
+			seg -= myw(g).Nsegs
+			g += 1
+		End While
 		Return g
 	End Function
 	''' <summary>

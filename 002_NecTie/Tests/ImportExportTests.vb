@@ -135,4 +135,16 @@ Public Class ImportExportTests
         Assert.Equal(13.0, MyAntenna.Env.EMedia(0).RDC, 4)
         Assert.Equal(0.005, MyAntenna.Env.EMedia(0).Cond, 5)
     End Sub
+
+    ' Each SY expression is -0.25: a sign after a name ending in e, or after an operator.
+    <Theory>
+    <InlineData("size-0.75")>
+    <InlineData("2*-0.125")>
+    <InlineData("size^-1/-8")>
+    <InlineData("0.25--size*-1")>
+    Public Sub NecSyExpressionsWithSignsGiveTheirValue(ByVal y1 As String)
+        mydecimal = "."
+        Assert.True(parsefile(WriteTemp("SY size=0.5, y=" & y1 & vbLf & "GW 1 11 0 y 0 0 0.25 0 0.001" & vbLf, ".nec")))
+        Assert.Equal(-0.25, MyAntenna.Geom.Wires(0).Y1, 9)
+    End Sub
 End Class

@@ -128,9 +128,10 @@ Module algebra
                     mystr &= " " & stin(i) & " "
                 Case "+", "-"
                     If i <> 0 Then
-                        ' A + or - right after e or E is kept attached so that "1e-4" stays one
-                        ' token. This applies after any e or E, not only after a digit.
-                        If stin(i - 1) = "e" Or stin(i - 1) = "E" Then 'this is to handle values in E-4 format 
+                        ' A + or - right after the e or E of a number is kept attached so that
+                        ' "1e-4" stays one token. After a name ending in e, as in "phase-1", it is
+                        ' an operator.
+                        If Text.RegularExpressions.Regex.IsMatch(stin.Substring(0, i), "(^|[^\w.])[\d.]+[eE]$") Then 'this is to handle values in E-4 format
                             mystr &= CStr(stin(i))
                         Else
                             mystr &= " " & CStr(stin(i)) & " "
@@ -194,9 +195,9 @@ Module algebra
             Case -1 : Return stin 'no delimiter found
             Case 0 : Return "" 'Delimiter at start of line
             ' Select Case checks cases in order, so a single delimiter character alone matches
-            ' Case 0 and returns "". A delimiter as the last character of a longer line is kept as
-            ' part of the text.
-            Case Len(stin) - 1 : Return stin 'Delimiter at end - so will be ignored
+            ' Case 0 and returns "". An apostrophe as the last character of a longer line is kept
+            ' as a feet mark; any other delimiter there is dropped.
+            Case Len(stin) - 1 : Return If(stin(idx) = "'"c, stin, stin.Substring(0, idx)) 'Delimiter at end
             Case Else
                 ' An apostrophe directly after a digit is a feet mark, so only ; { ! are treated
                 ' as comment starts for the rest of the line. "len = 10' ; side" gives "len =
@@ -233,11 +234,12 @@ Module algebra
             Case 0 : Return stin.Substring(1) 'Delimiter at start of line
             Case Len(stin) - 1 : Return "" 'Delimiter at end - so will be ignored
             Case Else
-                ' Only the first delimiter is examined here. When it is a feet mark, the result is
-                ' "".
+                ' When the first delimiter is a feet mark, the comment, as in StripComment, follows
+                ' the first ; { or !.
                 If stin(idx) = "'"c AndAlso IsNumeric(stin(idx - 1)) Then
                     'a ' after a number is a feet units label, not a comment
-                    Return ""
+                    idx = stin.IndexOfAny(";{!".ToCharArray)
+                    Return If(idx = -1 Or idx = Len(stin) - 1, "", stin.Substring(idx + 1))
                 Else
                     Return stin.Substring(idx + 1)
                 End If
@@ -263,7 +265,7 @@ Module algebra
         Select Case idx
             Case -1 : Return stin 'no delimiter found
             Case 0 : Return "" 'Delimiter at start of line
-            Case Len(stin) - 1 : Return stin 'Delimiter at end - so will be ignored
+            Case Len(stin) - 1 : Return If(stin(idx) = "'"c, stin, stin.Substring(0, idx)) 'Delimiter at end
             Case Else : Return stin.Substring(0, idx) 'strip out comment
         End Select
 
@@ -832,6 +834,8 @@ Module algebra
             If i > 0 And i < UBound(templ) Then 'found match
                 Dim tmpstr As String
                 Dim tmpval As Double
+                ' A sign right after the operator belongs to its operand: 2^-1 is 2^(-1).
+                If IsOp(templ(i + 1)) Then ReplaceParams(templ, i + 1, i + 2, templ(i + 1) & templ(i + 2))
                 tmpval = convnum(templ(i - 1)) ^ convnum(templ(i + 1))
                 tmpstr = "_S" & numsysvars.ToString
                 AddSVar(tmpstr, tmpval)
@@ -849,6 +853,7 @@ Module algebra
                 Dim tmpstr As String
                 Dim tmpval As Double
 
+                If IsOp(templ(i + 1)) Then ReplaceParams(templ, i + 1, i + 2, templ(i + 1) & templ(i + 2))
                 If templ(i) = "/" Then
                     tmpval = convnum(templ(i - 1)) / convnum(templ(i + 1))
                 Else
@@ -890,6 +895,7 @@ Module algebra
                 Dim tmpstr As String
                 Dim tmpval As Double
 
+                If IsOp(templ(i + 1)) Then ReplaceParams(templ, i + 1, i + 2, templ(i + 1) & templ(i + 2))
                 If templ(i) = "+" Then
                     tmpval = convnum(templ(i - 1)) + convnum(templ(i + 1))
                 Else
@@ -949,6 +955,7 @@ Module algebra
             End If
 
         End While
+        If tmp.Contains("(") Then RaiseError("Unmatched Brackets")
 
         Eval = convnum(reducestr(tmp))
     End Function
