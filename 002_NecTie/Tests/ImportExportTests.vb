@@ -1,4 +1,5 @@
 Imports System.IO
+Imports System.Windows.Forms
 
 ''' <summary>
 ''' Drives the NEC, ANT, YW/YO and EZ readers and the NEC writer through files, as the menu commands do.
@@ -15,6 +16,14 @@ Public Class ImportExportTests
         mydecimal = "."
         Return WriteTemp("CM test" & vbLf & "CE" & vbLf & "GW 1 11 0 -0.25 0 0 0.25 0 0.001" & vbLf &
                          "EX 0 1 6 0 " & ex & vbLf & "FR 0 1 0 0 300 1" & vbLf & "EN" & vbLf, ".nec")
+    End Function
+
+    ' Runs an import with a timer that closes the message box a failed import shows.
+    Private Shared Function Quiet(ByVal import As Func(Of Boolean)) As Boolean
+        Using t As New Timer With {.Interval = 300, .Enabled = True}
+            AddHandler t.Tick, Sub() If Application.OpenForms.Count > 0 Then Application.OpenForms(Application.OpenForms.Count - 1).Close()
+            Return import()
+        End Using
     End Function
 
     <Theory>
@@ -38,6 +47,27 @@ Public Class ImportExportTests
         Assert.Equal(1, MyAntenna.NumSources)
         Assert.Equal(1.0, MyAntenna.Sources(0).Magn, 6)
         Assert.Equal(90.0, MyAntenna.Sources(0).Phase, 6)
+        MyAntenna.Sources(0).WireNo = 0    ' on no wire: the export fails part way
+        Try
+            Assert.Throws(Of IndexOutOfRangeException)(Sub() savenec(fn))
+            FileOpen(1, fn, OpenMode.Input)  ' file 1 was closed
+        Finally
+            FileClose(1)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub NecLowerCaseCardsAndWholeWireLoadsExportWhole()
+        mydecimal = "."
+        Dim fn As String = WriteTemp("gw 1 11 0 -0.25 0 0 0.25 0 0.001" & vbLf & "gw 2 11 1 -0.25 0 1 0.25 0 0.001" & vbLf &
+                                     "ld 4 1 0 0 50 25" & vbLf & "ld 4 2 0 0 60 0" & vbLf & "ex 0 1 6 0 1 0" & vbLf, ".nec")
+        For pass As Integer = 1 To 2   ' the lower-case deck, then its export
+            Assert.True(Quiet(Function() parsefile(fn)))
+            Assert.Equal(2, MyAntenna.Geom.NoWires)
+            Assert.Equal(2, MyAntenna.NumLoads)
+            Assert.Equal(0.0, MyAntenna.Loads(1).PPosn)
+            fn = WriteTemp("", ".nec") : savenec(fn)
+        Next
     End Sub
 
     <Fact>
@@ -54,6 +84,17 @@ Public Class ImportExportTests
         Assert.Equal(25.0, MyAntenna.Loads(0).Reactance)
         Assert.Equal(60.0, MyAntenna.Loads(1).Resistance)
         Assert.Equal(0.0, MyAntenna.Loads(1).Reactance)
+    End Sub
+
+    <Fact>
+    Public Sub AntGroundFileWithBareFrequencyKeepsRcLoadResistance()
+        Assert.True(Quiet(Function() parseAntfile(WriteTemp("Vertical" & vbLf & "Perfect ground" & vbLf & "7.1" & vbLf & "1 wire, meters" & vbLf &
+                                          "10 0 0 0 0 0 10 0.004" & vbLf & "1 source" & vbLf & "wire 1 end1" & vbLf & "1 load" & vbLf &
+                                          "wire 1 center 50 ohms 10 pf" & vbLf, ".ant"))))
+        Assert.Equal(7.1, MyAntenna.FrequencyM, 6)
+        Assert.Equal(0, MyAntenna.Loads(0).Ltype)
+        Assert.Equal(50.0, MyAntenna.Loads(0).Resistance)
+        Assert.Equal(0.00000000001, MyAntenna.Loads(0).Capacitance, 15)
     End Sub
 
     <Fact>
@@ -99,6 +140,16 @@ Public Class ImportExportTests
         Assert.Equal(4, MyAntenna.Sources(0).WireNo)
         Assert.Equal(0.73, MyAntenna.Geom.Wires(6).Y1, 4)
         Assert.Equal(0.006, MyAntenna.Geom.Wires(6).Rad, 4)
+        Dim c As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")   ' decimal comma
+        Try   ' a point-decimal frequency and short element rows
+            Assert.True(Quiet(Function() parseYWfile(WriteTemp("Yagi" & vbLf & "14.000 14.175 14.350" & vbLf & "3 elements inches" & vbLf &
+                                              "        1.000 0.875" & vbLf & "0 80" & vbLf & "96.0 72.0 73.0" & vbLf & "180 66" & vbLf, ".yw"))))
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = c
+        End Try
+        Assert.Equal(14.175, MyAntenna.FrequencyM, 6)
+        Assert.Equal(5, MyAntenna.Geom.NoWires)
     End Sub
 
     <Fact>
@@ -107,7 +158,7 @@ Public Class ImportExportTests
         Dim put = Sub(o As Integer, v As Byte()) v.CopyTo(b, o)
         put(2, BitConverter.GetBytes(1S)) : put(5, BitConverter.GetBytes(7.1F))          ' NM, FMHz
         put(48, BitConverter.GetBytes(1S)) : put(50, BitConverter.GetBytes(1S)) : put(52, BitConverter.GetBytes(1S)) ' OldNW NSrc NL
-        b(54) = AscW("R") : put(63, BitConverter.GetBytes(1304S)) : b(117) = AscW("Z")  ' Gtype, Ck, LType
+        b(4) = AscW("R") : b(54) = AscW("R") : put(63, BitConverter.GetBytes(1304S)) : b(117) = AscW("Z")  ' BdryType, Gtype, Ck, LType
         put(128, BitConverter.GetBytes(1))                                                ' NW
         Dim f() As Single = {0.005, 13, 0, 0, 0, -5, 10, 0, 5, 10, 0.004}                 ' sigma eps coord ht, wire ends, dia
         For k As Integer = 0 To 10 : put(170 + 4 * k, BitConverter.GetBytes(f(k))) : Next
@@ -132,6 +183,7 @@ Public Class ImportExportTests
         Assert.Equal(-20.0, MyAntenna.Loads(0).Reactance, 4)
         Assert.Equal(-1, MyAntenna.Env.FreeSpaceFlag)
         Assert.Equal(1, MyAntenna.Env.NumMedia)
+        Assert.Equal(2, MyAntenna.Env.BoundaryType)   ' R: circular
         Assert.Equal(13.0, MyAntenna.Env.EMedia(0).RDC, 4)
         Assert.Equal(0.005, MyAntenna.Env.EMedia(0).Cond, 5)
     End Sub

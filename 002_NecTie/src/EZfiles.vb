@@ -409,9 +409,8 @@ Module EZfiles
                         Case "X"
                             .Env.BoundaryType = 1
                         Case Else
-                            .Env.BoundaryType = 0
+                            .Env.BoundaryType = 1 'defaults to linear
                     End Select
-                    .Env.BoundaryType = 1 'defaults to sommerville
 
                     For J = 1 To .Env.NumMedia
                         ' The radial count and radius come from record 1, so every medium gets the

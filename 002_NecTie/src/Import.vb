@@ -119,6 +119,7 @@ Module import
 
         If fn = "" Then Exit Sub
         FileOpen(1, fn, OpenMode.Output)
+        Try
         dummy = "CM  Exported by NEC-TIE "
         PrintLine(1, dummy)
         ' All comments but the last become CM cards, and the last closes the block as CE. With no
@@ -150,8 +151,9 @@ Module import
             For load = 0 To MyAntenna.NumLoads - 1
                 With MyAntenna.Loads(load)
                     ' A load on WireNo 0 is written with tag 0 and segment 0, which the wire-deck
-                    ' format reads as every segment of every wire.
-                    If .WireNo <> 0 Then loadMG = getseg(.PPosn, MyAntenna.Geom.Wires(.WireNo - 1).Nsegs) Else loadMG = 0
+                    ' format reads as every segment of every wire. A load at PPosn 0 lies on every
+                    ' pulse of its wire, so it is written with segment 0, the whole wire.
+                    If .WireNo <> 0 And .PPosn <> 0 Then loadMG = getseg(.PPosn, MyAntenna.Geom.Wires(.WireNo - 1).Nsegs) Else loadMG = 0
                     Select Case .Ltype
                         Case 0
                             dummy = "LD 0" & WireNo2Tag(.WireNo).ToString(" 0000 ") & loadMG & "  " & loadMG & "  " & C2D(.Resistance.ToString) & "  " + C2D(.Inductance.ToString) & "  " & C2D(.Capacitance.ToString)
@@ -200,7 +202,9 @@ Module import
         PrintLine(1, dummy)
         dummy = "EN "
         PrintLine(1, dummy)
-        FileClose(1)
+        Finally
+            FileClose(1) ' also when a write fails
+        End Try
     End Sub
 
     Public Function S2S10P(ByVal numin As Double) As String 'Formats a coordinate with a decimal point
@@ -243,8 +247,8 @@ Module import
     End Function
 
     ''' <summary>
-    ''' Counts lines whose first two characters equal cardtype exactly, so a lower-case card is not
-    ''' counted. FileClose sits outside the Try, so file 1 is closed even after a read error.
+    ''' Counts lines whose first two characters equal cardtype in any case, as parsefile reads
+    ''' them. FileClose sits outside the Try, so file 1 is closed even after a read error.
     ''' </summary>
     Public Function countcard(ByVal fn As String, ByVal cardtype As String) As Integer
         Dim totals As Integer = 0
@@ -255,7 +259,7 @@ Module import
             Do While Not EOF(1)
                 readit = LineInput(1)
                 If Len(readit) > 1 Then
-                    If readit.Substring(0, 2) = cardtype Then totals += 1
+                    If readit.Substring(0, 2).ToUpper = cardtype Then totals += 1
                 End If
             Loop
         Catch Ex As Exception
@@ -714,15 +718,15 @@ Module import
             ' falls back to 299.792458 MHz, a wavelength of 1 m.
             Select Case UBound(temparray2)
                 Case 0
-                    F_MHz = CDbl(temparray2(0)) * WAMP
+                    F_MHz = Val(temparray2(0)) * WAMP
                 Case 1
-                    F_MHz = CDbl(temparray2(0)) * WAMP
+                    F_MHz = Val(temparray2(0)) * WAMP
                 Case 2
-                    F_MHz = CDbl(temparray2(1)) * WAMP
+                    F_MHz = Val(temparray2(1)) * WAMP
                 Case 3
-                    F_MHz = CDbl(temparray2(1)) * WAMP
+                    F_MHz = Val(temparray2(1)) * WAMP
                 Case 4
-                    F_MHz = CDbl(temparray2(1)) * WAMP
+                    F_MHz = Val(temparray2(1)) * WAMP
                 Case Else
                     F_MHz = 299.792458
             End Select
@@ -770,7 +774,7 @@ Module import
                 ' are kept as comments.
                 If Len(readk) > 3 And rowcount < (Numberofsqs + 1) Then
                     temparray2 = parsestring(readk)
-                    Dim tempsp As String = readk.Substring(0, 8)
+                    Dim tempsp As String = (readk & "        ").Substring(0, 8) 'padded for short rows
                     ' A line starting with 8 blanks, or with a tab in its first two characters,
                     ' lists section diameters from its first token. A line starting with SPACING
                     ' lists them after the keyword. Either form sets the section count for the
@@ -985,7 +989,7 @@ Module import
             ' On a ground file a second token starting with "zone" gives a count of zone lines.
             ' These are skipped, and the line after them is the frequency line. The four-space
             ' padding lets Substring(0, 4) work on short tokens.
-            If ZFlag = -1 AndAlso (temparray2(1).ToLower & "    ").Substring(0, 4) = "zone" Then
+            If ZFlag = -1 AndAlso UBound(temparray2) > 0 AndAlso (temparray2(1).ToLower & "    ").Substring(0, 4) = "zone" Then
                 UselessFlag = True
                 Dim uno As Integer = CInt(temparray2(0))
                 For i As Integer = 1 To uno
@@ -1292,8 +1296,8 @@ Module import
                                                 End Select
                                             Next
                                             ' Resistance only becomes type 4, R + jX with X = 0.
-                                            ' Capacitance only becomes type 0, a series RLC with R
-                                            ' and L at 0.
+                                            ' Capacitance without inductance becomes type 0, a
+                                            ' series RLC with the given R and L at 0.
                                             If lIND = 0.0 Then
                                                 If lCAP = 0.0 Then
                                                     'only res:
@@ -1302,11 +1306,11 @@ Module import
                                                     ReDim .SCoeffs(.SOrder)
                                                     .Resistance = lRES
                                                     .Reactance = 0.0
-                                                Else ' capacitance only
+                                                Else ' capacitance, no inductance
                                                     .Ltype = 0
                                                     .SOrder = 0
                                                     ReDim .SCoeffs(.SOrder)
-                                                    .Resistance = 0.0
+                                                    .Resistance = lRES
                                                     .Inductance = 0.0
                                                     .Capacitance = lCAP
                                                 End If
@@ -1362,18 +1366,18 @@ Module import
                                     If IsNumeric(temparray2(0)) Then
                                         getWN_PPos(zattacher, ZFlag, dnowires, CInt(temparray2(0)), .PPosn, .WireNo)
                                         If UBound(temparray2) < 2 Then
-                                            .Resistance = CDbl(temparray2(1))
+                                            .Resistance = Val(temparray2(1))
                                             .Reactance = 0
                                         Else
-                                            .Resistance = CDbl(temparray2(1))
-                                            .Reactance = CDbl(temparray2(2))
+                                            .Resistance = Val(temparray2(1))
+                                            .Reactance = Val(temparray2(2))
                                         End If
                                     Else
                                         Select Case temparray2(0).ToLower
                                             Case "pulse"
                                                 getWN_PPos(zattacher, ZFlag, dnowires, CInt(temparray2(1)), .PPosn, .WireNo)
-                                                .Resistance = CDbl(temparray2(2))
-                                                If UBound(temparray2) < 3 Then .Reactance = 0 Else .Reactance = CDbl(temparray2(3))
+                                                .Resistance = Val(temparray2(2))
+                                                If UBound(temparray2) < 3 Then .Reactance = 0 Else .Reactance = Val(temparray2(3))
                                             Case Else
                                                 .WireNo = CInt(temparray2(1))
                                                 Select Case temparray2(2).ToLower
@@ -1387,11 +1391,11 @@ Module import
                                                         .PPosn = 50
                                                 End Select
                                                 If UBound(temparray2) < 4 Then
-                                                    .Resistance = CDbl(temparray2(3))
+                                                    .Resistance = Val(temparray2(3))
                                                     .Reactance = 0
                                                 Else
-                                                    .Resistance = CDbl(temparray2(3))
-                                                    .Reactance = CDbl(temparray2(4))
+                                                    .Resistance = Val(temparray2(3))
+                                                    .Reactance = Val(temparray2(4))
                                                 End If
                                         End Select
                                         .SOrder = 0
@@ -1423,7 +1427,7 @@ Module import
                                             temparray2 = parsestring(numstr)
                                             For i As Integer = 0 To .SOrder
                                                 If i <= numord Then
-                                                    .SCoeffs(i).Numerator = temparray2(i)
+                                                    .SCoeffs(i).Numerator = Val(temparray2(i))
                                                 Else
                                                     .SCoeffs(i).Numerator = 0.0
                                                 End If
@@ -1431,7 +1435,7 @@ Module import
                                             temparray2 = parsestring(denstr)
                                             For i As Integer = 0 To .SOrder
                                                 If i <= denord Then
-                                                    .SCoeffs(i).Denominator = temparray2(i)
+                                                    .SCoeffs(i).Denominator = Val(temparray2(i))
                                                 Else
                                                     .SCoeffs(i).Denominator = 0.0
                                                 End If
@@ -1464,7 +1468,7 @@ Module import
                                             temparray2 = parsestring(numstr)
                                             For i As Integer = 0 To .SOrder
                                                 If i <= numord Then
-                                                    .SCoeffs(i).Numerator = temparray2(i)
+                                                    .SCoeffs(i).Numerator = Val(temparray2(i))
                                                 Else
                                                     .SCoeffs(i).Numerator = 0.0
                                                 End If
@@ -1472,7 +1476,7 @@ Module import
                                             temparray2 = parsestring(denstr)
                                             For i As Integer = 0 To .SOrder
                                                 If i <= denord Then
-                                                    .SCoeffs(i).Denominator = temparray2(i)
+                                                    .SCoeffs(i).Denominator = Val(temparray2(i))
                                                 Else
                                                     .SCoeffs(i).Denominator = 0.0
                                                 End If
@@ -1487,8 +1491,8 @@ Module import
                                             For i As Integer = 0 To .SOrder
                                                 readk = LineInput(1)
                                                 temparray2 = parsestring(readk)
-                                                .SCoeffs(i).Numerator = CDbl(temparray2(0))
-                                                .SCoeffs(i).Denominator = CDbl(temparray2(1))
+                                                .SCoeffs(i).Numerator = Val(temparray2(0))
+                                                .SCoeffs(i).Denominator = Val(temparray2(1))
                                             Next
                                     End Select
                                 End If
