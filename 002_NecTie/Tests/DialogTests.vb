@@ -67,6 +67,32 @@ Public Class DialogTests
         l.Close()
     End Sub
     <Fact>
+    Public Sub ViewedSOrderPastTheLoadsOrder()
+        ThreeWireModel()
+        MyAntenna.NumLoads = 2
+        ReDim MyAntenna.Loads(2)
+        For i As Integer = 0 To 1
+            With MyAntenna.Loads(i)
+                .Ltype = -2 : .WireNo = 1 : .PPosn = 50 : .SOrder = 3 - 2 * i
+                ReDim .SCoeffs(.SOrder)
+            End With
+        Next
+        Dim onscroll As MethodInfo = GetType(ScrollBar).GetMethod("OnScroll", BindingFlags.NonPublic Or BindingFlags.Instance)
+        Dim l As New loadsFM
+        l.Show()
+        l.LoadNoNUD.Value = 2
+        l.SOHSB.Value = 3 : onscroll.Invoke(l.SOHSB, {New ScrollEventArgs(ScrollEventType.SmallIncrement, 3)})
+        l.NumNUD.Value = 7
+        GetType(loadsFM).GetMethod("NumNUD_Leave", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(l, {Nothing, EventArgs.Empty})
+        Assert.Equal("S^3", l.Scoefflab.Text)
+        l.LoadNoNUD.Value = 1
+        l.DelB.PerformClick()
+        Assert.Equal(1, l.SOHSB.Maximum)
+        Assert.Equal(0, l.SOHSB.Value)
+        Assert.Equal("S^0", l.Scoefflab.Text)
+        l.Close()
+    End Sub
+    <Fact>
     Public Sub DefineGroundKeepsMediaInEnv()
         ThreeWireModel()
         MyAntenna.Env.NumMedia = 0

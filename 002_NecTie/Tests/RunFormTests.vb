@@ -68,6 +68,21 @@ Public Class RunFormTests
     End Sub
 
     <Fact>
+    Public Sub SweepWithFileOutputWritesEveryRunToTheFile()
+        ImportDipole()
+        Dim fo As String = Path.GetTempFileName()
+        Dim f As MNrunFM = NecTie.My.MyProject.Forms.MNrunFM
+        Try
+            f.Show()
+            f.OutputCB.Checked = True : f.FileTB.Text = fo
+            Press(f, "Button1_Click")
+        Finally
+            Press(f, "Cancel_Button_Click") : OutputToConsole = True
+        End Try
+        Assert.Equal(28, Text.RegularExpressions.Regex.Matches(File.ReadAllText(fo), "IMPEDANCE =").Count)
+    End Sub
+
+    <Fact>
     Public Sub ViewPatternDrawsTheListedAngles()
         ' Zenith 10 to 90 and azimuth 0 to 350, both in steps of 10: no zenith 0.
         ReDim Field(323)

@@ -218,7 +218,8 @@ Public Class MNrunFM
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         Cursor.Current = Cursors.WaitCursor
         UpdateValues()
-        FileOpen(4, FileTB.Text, OpenMode.Output)
+        ' With the box ticked UpdateValues has opened this path as file 3 already.
+        If Not OutputCB.Checked Then FileOpen(4, FileTB.Text, OpenMode.Output)
         ConsoleTB.Text = ""
 
         Begun = True

@@ -51,7 +51,6 @@ Public Class loadsFM
         ' SOHSB.LargeChange is 1, so the bar can reach its Maximum: a Maximum of 3 lets orders 0
         ' to 3 be viewed.
         SOHSB.Maximum = maxsorder(myloads)
-        Scoefflab.Text = String.Format("S^{0:#0}", curorder)
         Call updatelist()                                                                       'This reflects changes in the nums and dens of higher order values that appear in the low for that load
     End Sub
 
@@ -224,6 +223,7 @@ Public Class loadsFM
             SOHSB.Maximum = maxsorder(myloads)
             ' SOHSB.Value must lie within the Maximum just set, or the scroll bar throws.
             SOHSB.Value = curorder
+            Scoefflab.Text = String.Format("S^{0:#0}", curorder)
             ' SetSelected raises LoadLB_SelectedIndexChanged, which does nothing while the index
             ' equals curload. It also needs curload to be within 0 to mynumloads-1.
             LoadLB.SetSelected(curload, True)
@@ -410,12 +410,12 @@ Public Class loadsFM
     End Sub
 
     Private Sub NumNUD_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles NumNUD.Leave
-        myloads(curload).SCoeffs(curorder).Numerator = NumNUD.Value
+        If curorder <= myloads(curload).SOrder Then myloads(curload).SCoeffs(curorder).Numerator = NumNUD.Value
         Call updatelist()
     End Sub
 
     Private Sub DenNUD_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles DenNUD.Leave
-        myloads(curload).SCoeffs(curorder).Denominator = DenNUD.Value
+        If curorder <= myloads(curload).SOrder Then myloads(curload).SCoeffs(curorder).Denominator = DenNUD.Value
         Call updatelist()
     End Sub
 
@@ -432,7 +432,6 @@ Public Class loadsFM
         myloads(curload).SOrder = SDomOrderNUD.Value
         If curorder > myloads(curload).SOrder Then
             curorder = myloads(curload).SOrder
-            Scoefflab.Text = String.Format("S^{0:#0}", curorder)
         End If
         SOHSB.Maximum = maxsorder(myloads)
         Call updatelist()
@@ -468,6 +467,7 @@ Public Class loadsFM
                 myloads(lc) = myloads(lc + 1)
             Next lc
             curload = 0                                             ' Set thecurrent load to 0 to prevent unforseen errors in other addressing functions and buttons
+            curorder = 0
             Call updatelist()                                       ' Update otbloads box and such 
         End If
     End Sub
