@@ -71,6 +71,17 @@ Public Class ImportExportTests
     End Sub
 
     <Fact>
+    Public Sub NecTagZeroTakesAbsoluteSegments()
+        mydecimal = "."
+        Assert.True(Quiet(Function() parsefile(WriteTemp("GW 1 10 0 -0.25 0 0 0.25 0 0.001" & vbLf & "GW 2 10 1 -0.25 0 1 0.25 0 0.001" & vbLf &
+                                                         "EX 0 0 15 0 1 0" & vbLf & "LD 4 0 13 13 50 0" & vbLf, ".nec"))))
+        Assert.Equal(2, MyAntenna.Sources(0).WireNo)
+        Assert.Equal(45.0, MyAntenna.Sources(0).PPosn, 9)
+        Assert.Equal(2, MyAntenna.Loads(0).WireNo)
+        Assert.Equal(25.0, MyAntenna.Loads(0).PPosn, 9)
+    End Sub
+
+    <Fact>
     Public Sub AntImpedanceByPulseReadsRAndX()
         Dim fn As String = WriteTemp("Dipole with loads" & vbLf & "Free space" & vbLf & "14.2 MHz" & vbLf &
                                      "1 wire, meters" & vbLf & "10 -5.28 0 10 5.28 0 10 0.002" & vbLf &

@@ -356,12 +356,15 @@ Module import
                             Case "EX"
                                 'Excitation
                                 If CInt(temparray(1)) = 0 Then
-                                    ' Only type 0 voltage sources are imported. A source whose tag
-                                    ' is 0 or matches no earlier GW card is skipped.
+                                    ' Only type 0 voltage sources are imported. With tag 0 the
+                                    ' segment number is absolute; a source whose tag matches no
+                                    ' earlier GW card is skipped.
                                     wirecounter = Tag2Idx(.Geom.Wires, temparray(2))
+                                    Dim exseg As Integer = CInt(temparray(3))
+                                    If wirecounter = -1 Then wirecounter = Seg2Idx(.Geom.Wires, exseg)
                                     If wirecounter > -1 Then
                                         .Sources(.NumSources).WireNo = wirecounter + 1
-                                        .Sources(.NumSources).PPosn = getpposn(temparray(3), .Geom.Wires(wirecounter).Nsegs, True)
+                                        .Sources(.NumSources).PPosn = getpposn(exseg, .Geom.Wires(wirecounter).Nsegs, True)
                                         ' A six-field EX card has the real and imaginary parts in
                                         ' fields 4 and 5. Longer cards carry them in fields 5 and
                                         ' 6. Example: 1 and 1 give a magnitude of 1.414.
@@ -386,10 +389,12 @@ Module import
                                 If wirecounter < 0 Then .Loads(.NumLoads).WireNo = 0 _
                                 Else .Loads(.NumLoads).WireNo = wirecounter + 1
 
-                                ' Segment 0 means the whole wire. A nonzero segment needs a tag
-                                ' matching a GW card read earlier, or the index is negative and
-                                ' the import fails.
-                                If CInt(temparray(3)) = 0 Then .Loads(.NumLoads).PPosn = 0 Else .Loads(.NumLoads).PPosn = getpposn(temparray(3), .Geom.Wires(wirecounter).Nsegs, True)
+                                ' Segment 0 means the whole wire. With tag 0 a nonzero segment
+                                ' is absolute; with a tag that matches no GW card read earlier,
+                                ' the index is negative and the import fails.
+                                Dim ldseg As Integer = CInt(temparray(3))
+                                If wirecounter = -1 And ldseg <> 0 Then wirecounter = Seg2Idx(.Geom.Wires, ldseg) : .Loads(.NumLoads).WireNo = wirecounter + 1
+                                If ldseg = 0 Then .Loads(.NumLoads).PPosn = 0 Else .Loads(.NumLoads).PPosn = getpposn(ldseg, .Geom.Wires(wirecounter).Nsegs, True)
                                 Select Case CInt(temparray(1))
                                     Case 0
                                         .Loads(.NumLoads).Ltype = 0
@@ -1671,6 +1676,18 @@ Module import
     ''' carries the tag. The scan runs to UBound, which includes the spare slot left by ReDim. That
     ''' slot's Ntag is never tested against 0, because tag 0 returns before the loop.
     ''' </summary>
+    ''' <summary>
+    ''' Returns the index of the wire that holds absolute segment seg, counting through the wires
+    ''' in order, and makes seg the segment's number on that wire. Past the last wire it raises.
+    ''' </summary>
+    Private Function Seg2Idx(ByRef myw() As Wire, ByRef seg As Integer) As Integer
+        Dim i As Integer = 0
+        While seg > myw(i).Nsegs
+            seg -= myw(i).Nsegs
+            i += 1
+        End While
+        Return i
+    End Function
     Private Function Tag2Idx(ByRef myw() As Wire, ByVal tag As Integer) As Integer
         Dim i As Integer
         Dim retidx As Integer = -2
