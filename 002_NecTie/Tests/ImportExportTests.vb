@@ -85,10 +85,12 @@ Public Class ImportExportTests
     Public Sub AntImpedanceByPulseReadsRAndX()
         Dim fn As String = WriteTemp("Dipole with loads" & vbLf & "Free space" & vbLf & "14.2 MHz" & vbLf &
                                      "1 wire, meters" & vbLf & "10 -5.28 0 10 5.28 0 10 0.002" & vbLf &
-                                     "1 source" & vbLf & "5 1 0" & vbLf & "2 loads" & vbLf & "impedance" & vbLf &
-                                     "pulse 3 50 25" & vbLf & "pulse 7 60" & vbLf, ".ant")
+                                     "1 source" & vbLf & "5 1 0" & vbLf & "4 loads" & vbLf & "impedance" & vbLf &
+                                     "pulse 3 50 25" & vbLf & "pulse 7 60" & vbLf & "pulse 1 70" & vbLf & "wire 1 end1 80" & vbLf, ".ant")
         Assert.True(parseAntfile(fn))
-        Assert.Equal(2, MyAntenna.NumLoads)
+        Assert.Equal(4, MyAntenna.NumLoads)
+        Assert.InRange(MyAntenna.Loads(2).PPosn, 1.0, 6.0)    ' the first pulse, not 0 (the whole wire)
+        Assert.Equal(MyAntenna.Loads(2).PPosn, MyAntenna.Loads(3).PPosn)
         Assert.Equal(4, MyAntenna.Loads(0).Ltype)
         Assert.Equal(1, MyAntenna.Loads(0).WireNo)
         Assert.Equal(50.0, MyAntenna.Loads(0).Resistance)

@@ -1259,7 +1259,8 @@ Module import
                                                     Case "center"
                                                         .PPosn = 50
                                                     Case "end1"
-                                                        .PPosn = 0
+                                                        ' 0 would put the load on every pulse: take the wire's first pulse.
+                                                        getWN_PPos(zattacher, ZFlag, dnowires, getPNUM(zattacher, ZFlag, dnowires, 0, .WireNo), .PPosn, .WireNo)
                                                     Case "end2"
                                                         .PPosn = 100
                                                     Case Else
@@ -1389,7 +1390,8 @@ Module import
                                                     Case "center"
                                                         .PPosn = 50
                                                     Case "end1"
-                                                        .PPosn = 0
+                                                        ' 0 would put the load on every pulse: take the wire's first pulse.
+                                                        getWN_PPos(zattacher, ZFlag, dnowires, getPNUM(zattacher, ZFlag, dnowires, 0, .WireNo), .PPosn, .WireNo)
                                                     Case "end2"
                                                         .PPosn = 100
                                                     Case Else
@@ -1451,7 +1453,8 @@ Module import
                                                 Case "center"
                                                     .PPosn = 50
                                                 Case "end1"
-                                                    .PPosn = 0
+                                                    ' 0 would put the load on every pulse: take the wire's first pulse.
+                                                    getWN_PPos(zattacher, ZFlag, dnowires, getPNUM(zattacher, ZFlag, dnowires, 0, .WireNo), .PPosn, .WireNo)
                                                 Case "end2"
                                                     .PPosn = 100
                                                 Case Else

@@ -54,6 +54,9 @@ exitme:
                     ' The position is rounded to a whole percent. For example, PNUM 8 on pulses
                     ' 5..15 gives CInt(300/10) = 30.
                     wn = j : ppos = CInt(100 * (PNUM - N_DINT_A(j, 1)) / (N_DINT_A(j, 2) - N_DINT_A(j, 1)))
+                    ' Position 0 means every pulse of the wire to a load, so the first pulse
+                    ' takes a position that getPNUM still maps to it.
+                    If ppos = 0 Then ppos = 40 / (N_DINT_A(j, 2) - N_DINT_A(j, 1))
                     Exit For
                 End If
             End If
