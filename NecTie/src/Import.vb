@@ -294,7 +294,7 @@ Module import
             ReDim .Loads(countcard(fn, "LD"))
             ' Unit names are registered as variables holding their value in metres, farads or
             ' henries, so numeric fields can be written with them.
-            initdef(1, 299.792458)
+            initdef(1, SoL)
             addvar("mm", 1 / 1000)
             addvar("cm", 1 / 100)
             addvar("in", 0.0254)
@@ -308,7 +308,6 @@ Module import
             Dim br_array() As String
             Try 'read file
                 FileOpen(1, fn, OpenMode.Input)
-                Dim lc As Integer = 0
                 While Not EOF(1)
                     readit = LineInput(1)
                     readk = StripComment(readit).ToLower
@@ -650,10 +649,10 @@ Module import
         Dim NumSpacings As Integer
         Dim temparray2() As String
         Dim gotspacings As Boolean = True
-        Dim WAMP As Double = 1
+        Dim fmult As Double = 1
         Dim Zheight As String = "0"
         Dim Zmetres As Double = 0.0
-        Dim F_MHz As Double = 299.792458
+        Dim F_MHz As Double = SoL
         Dim CondO As Double = 0.0
         Dim retbool As Boolean = True
         Dim ExtraC(1) As String
@@ -703,19 +702,19 @@ Module import
             ' A numeric last token means the frequency has no unit and is taken as MHz. Otherwise
             ' the unit word sets the multiplier to MHz.
             If BeginsWithNum(temparray2(UBound(temparray2)), 3) Then
-                WAMP = 1
+                fmult = 1
             Else
                 Select Case temparray2(UBound(temparray2)).ToUpper
                     Case "HZ"
-                        WAMP = 0.000001
+                        fmult = 0.000001
                     Case "KHZ"
-                        WAMP = 0.001
+                        fmult = 0.001
                     Case "MHZ"
-                        WAMP = 1.0
+                        fmult = 1.0
                     Case "GHZ"
-                        WAMP = 1000.0
+                        fmult = 1000.0
                     Case Else
-                        WAMP = 1
+                        fmult = 1
                 End Select
             End If
             ' With one or two tokens the frequency is the first token; with three to five it is
@@ -723,17 +722,17 @@ Module import
             ' falls back to 299.792458 MHz, a wavelength of 1 m.
             Select Case UBound(temparray2)
                 Case 0
-                    F_MHz = Val(temparray2(0)) * WAMP
+                    F_MHz = Val(temparray2(0)) * fmult
                 Case 1
-                    F_MHz = Val(temparray2(0)) * WAMP
+                    F_MHz = Val(temparray2(0)) * fmult
                 Case 2
-                    F_MHz = Val(temparray2(1)) * WAMP
+                    F_MHz = Val(temparray2(1)) * fmult
                 Case 3
-                    F_MHz = Val(temparray2(1)) * WAMP
+                    F_MHz = Val(temparray2(1)) * fmult
                 Case 4
-                    F_MHz = Val(temparray2(1)) * WAMP
+                    F_MHz = Val(temparray2(1)) * fmult
                 Case Else
-                    F_MHz = 299.792458
+                    F_MHz = SoL
             End Select
             FrefM = F_MHz
             'need another line.
@@ -750,8 +749,7 @@ Module import
             If UBound(temparray2) < 2 Then
                 scalefactor = 0.025400050800101603
             Else
-                Dim temps As String = temparray2(2).ToLower
-                Select Case temps
+                Select Case temparray2(2).ToLower
                     Case "inches", "in"
                         scalefactor = 0.025400050800101603
                     Case "feet", "ft", "fe", "'"
@@ -763,9 +761,9 @@ Module import
                     Case "millimeters", "mm", "mi"
                         scalefactor = 0.001
                     Case "wavelengths", "w", "wa"
-                        ' Converts wavelengths to metres, because 299.792458 / F_MHz is the
+                        ' Converts wavelengths to metres, because SoL / F_MHz is the
                         ' wavelength in metres. At 14 MHz one wavelength is 21.41 m.
-                        scalefactor = 299.792458 / F_MHz
+                        scalefactor = SoL / F_MHz
                     Case Else
                         scalefactor = 0.025400050800101603
                 End Select
@@ -857,7 +855,7 @@ Module import
                 .Geom.NoWires = wirecounter * 2 - Numberofsqs
                 ReDim .Geom.Wires(.Geom.NoWires)
                 wirecounter = 0
-                Dim driverno As Integer = 0 'last wire built on this element
+                Dim lastwire As Integer = 0 'last wire built on this element
                 For sqno As Integer = 1 To Numberofsqs
                     For element As Integer = 1 To NumberOfElements(sqno)
                         If element = 1 Then  ' first section is centred on the boom
@@ -872,7 +870,7 @@ Module import
                             .Geom.Wires(wirecounter).Rad = SQrads(sqno, element) / 2
                             .Geom.Wires(wirecounter).Ntag = wirecounter + 1
                             .Geom.Wires(wirecounter).Nsegs = 15
-                            driverno = wirecounter
+                            lastwire = wirecounter
                             wirecounter += 1
                             ' The centre wire of the second element row is the driven one.
                             ' wirecounter has already been incremented, so feedwire holds its
@@ -883,8 +881,8 @@ Module import
                         ElseIf SQrs(sqno, element) <> 0 Then
                             ' Each further section starts where the previous one on this element
                             ' ended and extends outward in +X. The next wire is its mirror in -X.
-                            .Geom.Wires(wirecounter).X1 = .Geom.Wires(driverno).X2
-                            .Geom.Wires(wirecounter).X2 = .Geom.Wires(driverno).X2 + SQrs(sqno, element)
+                            .Geom.Wires(wirecounter).X1 = .Geom.Wires(lastwire).X2
+                            .Geom.Wires(wirecounter).X2 = .Geom.Wires(lastwire).X2 + SQrs(sqno, element)
                             .Geom.Wires(wirecounter).Y1 = Positions(sqno)
                             .Geom.Wires(wirecounter).Y2 = Positions(sqno)
                             .Geom.Wires(wirecounter).Z1 = Zmetres
@@ -892,7 +890,7 @@ Module import
                             .Geom.Wires(wirecounter).Rad = SQrads(sqno, element) / 2
                             .Geom.Wires(wirecounter).Ntag = wirecounter + 1
                             .Geom.Wires(wirecounter).Nsegs = 15
-                            driverno = wirecounter
+                            lastwire = wirecounter
                             wirecounter += 1
                             .Geom.Wires(wirecounter).X1 = -.Geom.Wires(wirecounter - 1).X1
                             .Geom.Wires(wirecounter).X2 = -.Geom.Wires(wirecounter - 1).X2
@@ -937,7 +935,7 @@ Module import
     End Function
     '-----------------
     Public Function parseAntfile(ByVal fn As String) As Boolean
-        Dim UselessFlag As Boolean = False
+        Dim ResegFlag As Boolean = False
         Dim readk As String = ""
         Dim temparray2() As String
         Dim dnowires As Integer = 0 'total no of Wires in file
@@ -951,11 +949,11 @@ Module import
         Dim shift_y As Double
         Dim shift_z As Double
         Dim temp_wire As Wire 'reflected wire
-        Dim zattacher(1) As Wire 'wires read from the file
+        Dim zwires(1) As Wire 'wires read from the file
         Dim zsources(1) As Source
         Dim zloads(1) As Load
-        Dim WAMP As Double = 1
-        Dim F_MHz As Double = 299.792458
+        Dim fmult As Double = 1
+        Dim F_MHz As Double = SoL
         Dim movem As Boolean = False
         Dim ZFlag As Integer = 1
         Dim CondO As Double = 0.0
@@ -995,7 +993,7 @@ Module import
             ' These are skipped, and the line after them is the frequency line. The four-space
             ' padding lets Substring(0, 4) work on short tokens.
             If ZFlag = -1 AndAlso UBound(temparray2) > 0 AndAlso (temparray2(1).ToLower & "    ").Substring(0, 4) = "zone" Then
-                UselessFlag = True
+                ResegFlag = True
                 Dim uno As Integer = CInt(temparray2(0))
                 For i As Integer = 1 To uno
                     readk = StripComment(LineInput(1))
@@ -1011,34 +1009,34 @@ Module import
                 temparray2 = parsestring(readk)
             End If
             If BeginsWithNum(temparray2(UBound(temparray2)), 3) Then
-                WAMP = 1
+                fmult = 1
             Else
                 Select Case temparray2(UBound(temparray2)).ToUpper
                     Case "HZ"
-                        WAMP = 0.000001
+                        fmult = 0.000001
                     Case "KHZ"
-                        WAMP = 0.001
+                        fmult = 0.001
                     Case "MHZ"
-                        WAMP = 1.0
+                        fmult = 1.0
                     Case "GHZ"
-                        WAMP = 1000.0
+                        fmult = 1000.0
                     Case Else
-                        WAMP = 1
+                        fmult = 1
                 End Select
             End If
             Select Case UBound(temparray2)
                 Case 0
-                    F_MHz = Val(temparray2(0)) * WAMP
+                    F_MHz = Val(temparray2(0)) * fmult
                 Case 1
-                    F_MHz = Val(temparray2(0)) * WAMP
+                    F_MHz = Val(temparray2(0)) * fmult
                 Case 2
-                    F_MHz = Val(temparray2(1)) * WAMP
+                    F_MHz = Val(temparray2(1)) * fmult
                 Case 3
-                    F_MHz = Val(temparray2(1)) * WAMP
+                    F_MHz = Val(temparray2(1)) * fmult
                 Case 4
-                    F_MHz = Val(temparray2(1)) * WAMP
+                    F_MHz = Val(temparray2(1)) * fmult
                 Case Else
-                    F_MHz = 299.792458
+                    F_MHz = SoL
             End Select
             FrefM = F_MHz
             readk = StripComment(LineInput(1))
@@ -1047,7 +1045,7 @@ Module import
             Loop
             temparray2 = parsestring(readk)
             dnowires = CInt(temparray2(0))
-            ReDim zattacher(dnowires)
+            ReDim zwires(dnowires)
 
             If UBound(temparray2) < 2 Then
                 scalefactor = 0.025400050800101603
@@ -1056,11 +1054,10 @@ Module import
                 ' name looked up by Getcond. The last token is always the length unit.
                 If temparray2(1).ToLower <> "wire" And temparray2(1).ToLower <> "wires" Then
                     CondO = Getcond(temparray2(1))
-                    UselessFlag = True
+                    ResegFlag = True
                 End If
 
-                Dim temps As String = temparray2(UBound(temparray2)).ToLower
-                Select Case temps
+                Select Case temparray2(UBound(temparray2)).ToLower
                     Case "inches", "in"
                         scalefactor = 0.025400050800101603
                     Case "feet", "ft", "fe", "'"
@@ -1072,7 +1069,7 @@ Module import
                     Case "millimeters", "mm", "mi"
                         scalefactor = 0.001
                     Case "wavelengths", "w", "wa"
-                        scalefactor = 299.792458 / F_MHz
+                        scalefactor = SoL / F_MHz
                     Case Else
                         scalefactor = 0.025400050800101603
                 End Select
@@ -1096,7 +1093,7 @@ Module import
                         Case 0
                             Select Case temparray2(0).ToLower
                                 Case "shift"
-                                    UselessFlag = True
+                                    ResegFlag = True
                                     ' Shift tokens come in name-value pairs. "end" clears all
                                     ' three offsets. Any other name is kept as a comment line.
                                     For i As Integer = 1 To UBound(temparray2) Step 2
@@ -1119,16 +1116,16 @@ Module import
                                         End Select
                                     Next
                                 Case "rotate"
-                                    UselessFlag = True
+                                    ResegFlag = True
                                     NumberofExtraC += 1
                                     ReDim Preserve ExtraC(NumberofExtraC)
                                     ExtraC(NumberofExtraC - 1) = readk
                                 Case Else
                                     If isDefine(templine) Then
                                         addvar(getLHS(templine), Eval(getRHS(templine)))
-                                        UselessFlag = True
+                                        ResegFlag = True
                                     Else
-                                        With zattacher(currentc)
+                                        With zwires(currentc)
                                             .Ntag = currentc + 1
                                             ' Shifts are added before scaling, so they are in file
                                             ' units. Example: x 2 in inches moves the wire by 2 *
@@ -1147,15 +1144,15 @@ Module import
                                             ' value and also turns on resegmenting for the wires
                                             ' that follow.
                                             If tempnoseg < 0 Then
-                                                UselessFlag = True
+                                                ResegFlag = True
                                                 .Nsegs = -(tempnoseg)
-                                            ElseIf UselessFlag Or tempnoseg = 1 Then
+                                            ElseIf ResegFlag Or tempnoseg = 1 Then
                                                 ' Once any flag-setting line has been seen, later
                                                 ' wires with a positive count are resegmented. This
                                                 ' uses an even count at 20 per wavelength, never
                                                 ' fewer than the file gave. Example: a 10 m wire at
                                                 ' 14 MHz gives 9.34, rounded to 9, made even to 10.
-                                                autoseg(zattacher(currentc), F_MHz, True, 20)
+                                                autoseg(zwires(currentc), F_MHz, True, 20)
                                                 If .Nsegs < tempnoseg Then .Nsegs = tempnoseg
                                             Else
                                                 .Nsegs = tempnoseg
@@ -1188,14 +1185,14 @@ Module import
                                     ' Keyword forms carry magnitude and phase in fields 3 and 4,
                                     ' or default to 1 and 0.
                                     If IsNumeric(temparray2(0)) Then
-                                        getWN_PPos(zattacher, ZFlag, dnowires, CInt(convnum(temparray2(0))), .PPosn, .WireNo)
+                                        getWN_PPos(zwires, ZFlag, dnowires, CInt(convnum(temparray2(0))), .PPosn, .WireNo)
                                         .Magn = convnum(temparray2(1))
                                         .Phase = convnum(temparray2(2))
                                     Else
-                                        UselessFlag = True
+                                        ResegFlag = True
                                         Select Case temparray2(0).ToLower
                                             Case "pulse"
-                                                getWN_PPos(zattacher, ZFlag, dnowires, CInt(convnum(temparray2(1))), .PPosn, .WireNo)
+                                                getWN_PPos(zwires, ZFlag, dnowires, CInt(convnum(temparray2(1))), .PPosn, .WireNo)
                                             Case "wire"
                                                 .WireNo = CInt(convnum(temparray2(1)))
                                                 Select Case temparray2(2).ToLower
@@ -1224,7 +1221,7 @@ Module import
                                 End With
                             End If
                         Case 3 'no of loads
-                            DNoloads = CInt(Val(CStr(temparray2(0))))
+                            DNoloads = CInt(Val(temparray2(0)))
                             If DNoloads > 0 Then
                                 ReDim zloads(DNoloads)
                                 currentg = 4
@@ -1252,7 +1249,7 @@ Module import
                                     Case "wire", "pulse"
                                         With zloads(currentl)
                                             If temparray2(0).ToLower = "pulse" Then
-                                                getWN_PPos(zattacher, ZFlag, dnowires, CInt(temparray2(1)), .PPosn, .WireNo)
+                                                getWN_PPos(zwires, ZFlag, dnowires, CInt(temparray2(1)), .PPosn, .WireNo)
                                             Else
                                                 .WireNo = CInt(temparray2(1))
                                                 Select Case temparray2(2).ToLower
@@ -1260,7 +1257,7 @@ Module import
                                                         .PPosn = 50
                                                     Case "end1"
                                                         ' 0 would put the load on every pulse: take the wire's first pulse.
-                                                        getWN_PPos(zattacher, ZFlag, dnowires, getPNUM(zattacher, ZFlag, dnowires, 0, .WireNo), .PPosn, .WireNo)
+                                                        getWN_PPos(zwires, ZFlag, dnowires, getPNUM(zwires, ZFlag, dnowires, 0, .WireNo), .PPosn, .WireNo)
                                                     Case "end2"
                                                         .PPosn = 100
                                                     Case Else
@@ -1370,7 +1367,7 @@ Module import
                                 If Not LapFlag Then
                                     .Ltype = 4
                                     If IsNumeric(temparray2(0)) Then
-                                        getWN_PPos(zattacher, ZFlag, dnowires, CInt(temparray2(0)), .PPosn, .WireNo)
+                                        getWN_PPos(zwires, ZFlag, dnowires, CInt(temparray2(0)), .PPosn, .WireNo)
                                         If UBound(temparray2) < 2 Then
                                             .Resistance = Val(temparray2(1))
                                             .Reactance = 0
@@ -1381,7 +1378,7 @@ Module import
                                     Else
                                         Select Case temparray2(0).ToLower
                                             Case "pulse"
-                                                getWN_PPos(zattacher, ZFlag, dnowires, CInt(temparray2(1)), .PPosn, .WireNo)
+                                                getWN_PPos(zwires, ZFlag, dnowires, CInt(temparray2(1)), .PPosn, .WireNo)
                                                 .Resistance = Val(temparray2(2))
                                                 If UBound(temparray2) < 3 Then .Reactance = 0 Else .Reactance = Val(temparray2(3))
                                             Case Else
@@ -1391,7 +1388,7 @@ Module import
                                                         .PPosn = 50
                                                     Case "end1"
                                                         ' 0 would put the load on every pulse: take the wire's first pulse.
-                                                        getWN_PPos(zattacher, ZFlag, dnowires, getPNUM(zattacher, ZFlag, dnowires, 0, .WireNo), .PPosn, .WireNo)
+                                                        getWN_PPos(zwires, ZFlag, dnowires, getPNUM(zwires, ZFlag, dnowires, 0, .WireNo), .PPosn, .WireNo)
                                                     Case "end2"
                                                         .PPosn = 100
                                                     Case Else
@@ -1412,7 +1409,7 @@ Module import
                                     .Ltype = -2
                                     Select Case temparray2(0).ToLower
                                         Case "pulse"
-                                            getWN_PPos(zattacher, ZFlag, dnowires, CInt(temparray2(1)), .PPosn, .WireNo)
+                                            getWN_PPos(zwires, ZFlag, dnowires, CInt(temparray2(1)), .PPosn, .WireNo)
                                             Dim numord, denord As Integer
                                             Dim numstr, denstr As String
                                             ' The numerator and denominator lines are read raw,
@@ -1454,7 +1451,7 @@ Module import
                                                     .PPosn = 50
                                                 Case "end1"
                                                     ' 0 would put the load on every pulse: take the wire's first pulse.
-                                                    getWN_PPos(zattacher, ZFlag, dnowires, getPNUM(zattacher, ZFlag, dnowires, 0, .WireNo), .PPosn, .WireNo)
+                                                    getWN_PPos(zwires, ZFlag, dnowires, getPNUM(zwires, ZFlag, dnowires, 0, .WireNo), .PPosn, .WireNo)
                                                 Case "end2"
                                                     .PPosn = 100
                                                 Case Else
@@ -1490,7 +1487,7 @@ Module import
                                                 End If
                                             Next
                                         Case Else
-                                            getWN_PPos(zattacher, ZFlag, dnowires, CInt(temparray2(0)), .PPosn, .WireNo)
+                                            getWN_PPos(zwires, ZFlag, dnowires, CInt(temparray2(0)), .PPosn, .WireNo)
                                             ' In the tabular form the second field is the order,
                                             ' followed by SOrder + 1 lines of numerator and
                                             ' denominator pairs.
@@ -1538,7 +1535,7 @@ Module import
                     ' The For upper bound is evaluated once, so wires appended in this loop are
                     ' not mirrored again.
                     For i As Integer = 0 To dnowires - 1
-                        With zattacher(i)
+                        With zwires(i)
                             If .Y1 < 0 Or .Y2 < 0 Then
                             Else
                                 temp_wire.X1 = .X1
@@ -1551,28 +1548,28 @@ Module import
                                 For j As Integer = 0 To dnowires - 1
                                     ' Exact Double equality is used, so a mirror partner that
                                     ' differs only by rounding counts as a new wire.
-                                    If temp_wire.X1 = zattacher(j).X1 And temp_wire.Y1 = zattacher(j).Y1 And temp_wire.Z1 = zattacher(j).Z1 And temp_wire.X2 = zattacher(j).X2 And temp_wire.Y2 = zattacher(j).Y2 And temp_wire.Z2 = zattacher(j).Z2 Then
+                                    If temp_wire.X1 = zwires(j).X1 And temp_wire.Y1 = zwires(j).Y1 And temp_wire.Z1 = zwires(j).Z1 And temp_wire.X2 = zwires(j).X2 And temp_wire.Y2 = zwires(j).Y2 And temp_wire.Z2 = zwires(j).Z2 Then
                                         checkm = True
                                     End If
-                                    If temp_wire.X1 = zattacher(j).X2 And temp_wire.Y1 = zattacher(j).Y2 And temp_wire.Z1 = zattacher(j).Z2 And temp_wire.X2 = zattacher(j).X1 And temp_wire.Y2 = zattacher(j).Y1 And temp_wire.Z2 = zattacher(j).Z1 Then
+                                    If temp_wire.X1 = zwires(j).X2 And temp_wire.Y1 = zwires(j).Y2 And temp_wire.Z1 = zwires(j).Z2 And temp_wire.X2 = zwires(j).X1 And temp_wire.Y2 = zwires(j).Y1 And temp_wire.Z2 = zwires(j).Z1 Then
                                         checkm = True
                                     End If
                                 Next
                                 If Not checkm Then 'then we have a singular piece of new wire.
                                     dnowires += 1 'new wire no after copy
-                                    ReDim Preserve zattacher(dnowires)
-                                    zattacher(dnowires - 1).Ntag = dnowires + 1
-                                    zattacher(dnowires - 1).Nsegs = .Nsegs
-                                    zattacher(dnowires - 1).X1 = .X1
-                                    zattacher(dnowires - 1).Y1 = -.Y1
-                                    zattacher(dnowires - 1).Z1 = .Z1
-                                    zattacher(dnowires - 1).X2 = .X2
-                                    zattacher(dnowires - 1).Y2 = -.Y2
-                                    zattacher(dnowires - 1).Z2 = .Z2
-                                    zattacher(dnowires - 1).Rad = .Rad
+                                    ReDim Preserve zwires(dnowires)
+                                    zwires(dnowires - 1).Ntag = dnowires + 1
+                                    zwires(dnowires - 1).Nsegs = .Nsegs
+                                    zwires(dnowires - 1).X1 = .X1
+                                    zwires(dnowires - 1).Y1 = -.Y1
+                                    zwires(dnowires - 1).Z1 = .Z1
+                                    zwires(dnowires - 1).X2 = .X2
+                                    zwires(dnowires - 1).Y2 = -.Y2
+                                    zwires(dnowires - 1).Z2 = .Z2
+                                    zwires(dnowires - 1).Rad = .Rad
                                     'duplicate sources on the reflected wire.
                                     For j As Integer = 0 To Dnosources - 1
-                                        If zsources(j).WireNo = CInt(i + 1) Then
+                                        If zsources(j).WireNo = i + 1 Then
                                             If ((.Y1 = 0) And (zsources(j).PPosn = 0)) Or ((.Y2 = 0) And (zsources(j).PPosn = 100)) Then
                                                 'source sits on the mirror plane
                                             Else
@@ -1588,7 +1585,7 @@ Module import
                                     ' Loads follow the same rule as sources. A load at a
                                     ' mirror-plane end stays single.
                                     For j As Integer = 0 To DNoloads - 1
-                                        If zloads(j).WireNo = CInt(i + 1) Then
+                                        If zloads(j).WireNo = i + 1 Then
                                             If ((.Y1 = 0) And (zloads(j).PPosn = 0)) Or ((.Y2 = 0) And (zloads(j).PPosn = 100)) Then
                                                 'load sits on the mirror plane
                                             Else
@@ -1611,7 +1608,7 @@ Module import
                 .Geom.NoWires = dnowires
                 ReDim .Geom.Wires(.Geom.NoWires)
                 For i As Integer = 0 To dnowires - 1
-                    .Geom.Wires(i) = zattacher(i)
+                    .Geom.Wires(i) = zwires(i)
                 Next i
                 .Geom.NoSegments = totalsegs()
 
@@ -1675,11 +1672,6 @@ Module import
     End Function
 
     ''' <summary>
-    ''' Maps a tag number to a zero-based wire index. It returns -1 for tag 0 and -2 when no wire
-    ''' carries the tag. The scan runs to UBound, which includes the spare slot left by ReDim. That
-    ''' slot's Ntag is never tested against 0, because tag 0 returns before the loop.
-    ''' </summary>
-    ''' <summary>
     ''' Returns the index of the wire that holds absolute segment seg, counting through the wires
     ''' in order, and makes seg the segment's number on that wire. Past the last wire it raises.
     ''' </summary>
@@ -1691,16 +1683,19 @@ Module import
         End While
         Return i
     End Function
+    ''' <summary>
+    ''' Maps a tag number to a zero-based wire index. It returns -1 for tag 0 and -2 when no wire
+    ''' carries the tag. The scan runs to UBound, which includes the spare slot left by ReDim. That
+    ''' slot's Ntag is never tested against 0, because tag 0 returns before the loop.
+    ''' </summary>
     Private Function Tag2Idx(ByRef myw() As Wire, ByVal tag As Integer) As Integer
         Dim i As Integer
         Dim retidx As Integer = -2
         Dim nw As Integer = UBound(myw)
-        Dim wtag As Integer
 
         If tag <> 0 Then
             For i = 0 To nw
-                wtag = myw(i).Ntag
-                If wtag = tag Then
+                If myw(i).Ntag = tag Then
                     retidx = i
                     Exit For
                 End If
@@ -1780,18 +1775,18 @@ Module import
     ''' </summary>
     Public Sub autoseg(ByRef wrs() As Wire, ByVal numW As Integer, ByVal fr As Double, ByVal Mini As Boolean, ByVal DS As Integer)
         'wavelength in metres
-        Dim hw As Double = 299.792458 / fr
+        Dim w As Double = SoL / fr
         'segments per metre
-        Dim halfwave As Double = DS / hw
+        Dim segspermetre As Double = DS / w
         ' set to even Numsegs if Mini is true, otherwise odd.
         For i As Integer = 0 To numW - 1
             With wrs(i)
                 ' Mini gives even counts of at least 2. Otherwise the count is odd and at least 1.
                 If Mini Then
-                    .Nsegs = MakeEven(wlength(wrs(i)) * halfwave)
+                    .Nsegs = MakeEven(wlength(wrs(i)) * segspermetre)
                     If .Nsegs < 2 Then .Nsegs = 2
                 Else
-                    .Nsegs = MakeOdd(wlength(wrs(i)) * halfwave)
+                    .Nsegs = MakeOdd(wlength(wrs(i)) * segspermetre)
                     If .Nsegs < 1 Then .Nsegs = 1
                 End If
             End With
@@ -1802,17 +1797,17 @@ Module import
     ''' Single-wire form of autoseg, with the same rounding and minimums.
     ''' </summary>
     Public Sub autoseg(ByRef wr As Wire, ByVal fr As Double, ByVal Mini As Boolean, ByVal DS As Integer)
-        Dim hw As Double = 299.792458 / fr
+        Dim w As Double = SoL / fr
         'segments per metre
-        Dim halfwave As Double = DS / hw
+        Dim segspermetre As Double = DS / w
         ' set to even Numsegs if Mini is true, otherwise odd.
 
         With wr
             If Mini Then
-                .Nsegs = MakeEven(wlength(wr) * halfwave)
+                .Nsegs = MakeEven(wlength(wr) * segspermetre)
                 If .Nsegs < 2 Then .Nsegs = 2
             Else
-                .Nsegs = MakeOdd(wlength(wr) * halfwave)
+                .Nsegs = MakeOdd(wlength(wr) * segspermetre)
                 If .Nsegs < 1 Then .Nsegs = 1
             End If
         End With
