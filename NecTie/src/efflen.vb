@@ -162,25 +162,25 @@ Module efflen
     Public Sub EFFLEN(ByRef NUMEL As Integer, ByRef COMPONENTLEN(,) As Double, ByRef COMPONENTDIA(,) As Double, ByRef ELENGT() As Double, ByRef ELDIAM() As Double, ByRef NUMCOMPONENTS() As Integer)
         '  Effective length of element
         Dim i As Integer
-        Dim COMPDIA(), COMPARR(), MATERIAL() As Double
+        Dim COMPDIA(), COMPARR(), CUMLEN() As Double
         Dim COMPL, COMPSI, AM, AL, AH, BM, BH, BHH, AN, BN9, BN10, BL1, BHH1, BL2, BHH2, CA, CH, B, CAB, BSI, DIAFUN As Double
         Dim k As Integer
-        ReDim COMPDIA(NUMEL), COMPARR(NUMEL), MATERIAL(Max(NUMEL, 10))
+        ReDim COMPDIA(NUMEL), COMPARR(NUMEL), CUMLEN(Max(NUMEL, 10))
         ' code translated FROM 'efflen.BAS' an arbitrary element isn't central loaded with
         'specifie values of central loading
         'from effective length for uniform current and end charges Kraus 8.20P307
         For i = 1 To NUMEL
             COMPARR(i) = 0
             COMPSI = 0
-            MATERIAL(0) = 0
-            MATERIAL(i) = 0
+            CUMLEN(0) = 0
+            CUMLEN(i) = 0
             ELENGT(i) = 0
             For k = 1 To NUMCOMPONENTS(i)
                 COMPARR(i) = COMPARR(i) + COMPONENTLEN(i, k)
-                ' MATERIAL holds running distances from the element centre, not materials.
-                ' MATERIAL(k) is the summed length of components 1..k, with MATERIAL(0) = 0, so at
+                ' CUMLEN holds running distances from the element centre.
+                ' CUMLEN(k) is the summed length of components 1..k, with CUMLEN(0) = 0, so at
                 ' most 10 components per element fit.
-                MATERIAL(k) = MATERIAL(k - 1) + COMPONENTLEN(i, k)
+                CUMLEN(k) = CUMLEN(k - 1) + COMPONENTLEN(i, k)
                 ' COMPSI accumulates length times ln(radius), so COMPSI / COMPARR(i) is the
                 ' length-weighted mean log radius that each component term below is measured
                 ' against.
@@ -198,13 +198,13 @@ Module efflen
                 ' Each component adds its log-radius deviation from that mean, weighted by the
                 ' change of sin or cos across the fraction of the half-length it spans. A uniform
                 ' element makes every deviation 0, so AH, AL, BM and BHH stay 0.
-                AN = 60 * (Log(COMPONENTDIA(i, k) / 2) - COMPSI / COMPARR(i)) * ((Sin(3.141593 * MATERIAL(k) / COMPARR(i))) - (Sin(3.141593 * MATERIAL(k - 1) / COMPARR(i))))
+                AN = 60 * (Log(COMPONENTDIA(i, k) / 2) - COMPSI / COMPARR(i)) * ((Sin(3.141593 * CUMLEN(k) / COMPARR(i))) - (Sin(3.141593 * CUMLEN(k - 1) / COMPARR(i))))
                 AH = AH + AN
-                AM = -60 * (Log(COMPONENTDIA(i, k) / 2) - COMPSI / COMPARR(i)) * ((Cos(3.141593 * MATERIAL(k) / COMPARR(i))) - (Cos(3.141593 * MATERIAL(k - 1) / COMPARR(i))))
+                AM = -60 * (Log(COMPONENTDIA(i, k) / 2) - COMPSI / COMPARR(i)) * ((Cos(3.141593 * CUMLEN(k) / COMPARR(i))) - (Cos(3.141593 * CUMLEN(k - 1) / COMPARR(i))))
                 AL = AL + AM
-                BN9 = 120 * (Log(COMPONENTDIA(i, k) / 2) - COMPSI / COMPARR(i)) * ((MATERIAL(k) * Cos(3.141593 * MATERIAL(k) / COMPARR(i))) - (MATERIAL(k - 1) * Cos(3.141593 * MATERIAL(k - 1) / COMPARR(i)))) / COMPARR(i)
+                BN9 = 120 * (Log(COMPONENTDIA(i, k) / 2) - COMPSI / COMPARR(i)) * ((CUMLEN(k) * Cos(3.141593 * CUMLEN(k) / COMPARR(i))) - (CUMLEN(k - 1) * Cos(3.141593 * CUMLEN(k - 1) / COMPARR(i)))) / COMPARR(i)
                 BM = BM + BN9
-                BN10 = 120 * (Log(COMPONENTDIA(i, k) / 2) - COMPSI / COMPARR(i)) * ((MATERIAL(k) * Sin(3.141593 * MATERIAL(k) / COMPARR(i))) - (MATERIAL(k - 1) * Sin(3.141593 * MATERIAL(k - 1) / COMPARR(i)))) / COMPARR(i)
+                BN10 = 120 * (Log(COMPONENTDIA(i, k) / 2) - COMPSI / COMPARR(i)) * ((CUMLEN(k) * Sin(3.141593 * CUMLEN(k) / COMPARR(i))) - (CUMLEN(k - 1) * Sin(3.141593 * CUMLEN(k - 1) / COMPARR(i)))) / COMPARR(i)
                 BHH = BHH + BN10
             Next k
             ' calculate Kraus elength12 and eldiam
@@ -296,7 +296,7 @@ Module efflen
     ''' 17th token raises IndexOutOfRangeException.
     ''' </summary>
     Public Function parsestringYC(ByRef instring As String) As String()
-        Dim i, x, length, y As Integer
+        Dim i, x, y As Integer
         Dim ws As Boolean = True
         Dim wstore As Integer = 0
         x = 0
@@ -461,23 +461,23 @@ Module efflen
     Public Sub ConvertToMonotaper()
         Dim NOEL1 As Integer
 
-        Dim compcl(,), compcd(,), temp1(), dsgtemp(), maxlength() As Double
+        Dim compcl(,), compcd(,), ELT2(), ELR2(), elposn() As Double
         Dim compno() As Integer
-        Dim etype As Integer = 0
+        Dim numels As Integer = 0
         Dim NOCOMPS As Integer = 10
 
-        ReDim compcl(etype, NOCOMPS)
-        ReDim compcd(etype, NOCOMPS)
-        ReDim temp1(etype)
-        ReDim dsgtemp(etype)
-        ReDim compno(etype)
+        ReDim compcl(numels, NOCOMPS)
+        ReDim compcd(numels, NOCOMPS)
+        ReDim ELT2(numels)
+        ReDim ELR2(numels)
+        ReDim compno(numels)
         Dim driveel As Integer = 0
         NOEL1 = 0
         Dim loadsUnChanged, haveloads, XContinuety As Boolean
         Dim ALoad As Load
         Dim wiresOK As Boolean
         Dim height As Double = 0.0
-        ReDim maxlength(etype)
+        ReDim elposn(numels)
         XContinuety = False
         Dim pseudosegln As Double = 0.00001
         haveloads = False
@@ -580,16 +580,16 @@ Module efflen
                             element = element + 1
                         End If
                     Next
-                    etype = element
-                    ReDim compcl(etype, 10)
-                    ReDim compcd(etype, 10)
-                    ReDim compno(etype)
-                    ReDim maxlength(etype)
+                    numels = element
+                    ReDim compcl(numels, NOCOMPS)
+                    ReDim compcd(numels, NOCOMPS)
+                    ReDim compno(numels)
+                    ReDim elposn(numels)
 
                     ReDim Preserve ylevel(element - 1)
                     Array.Sort(ylevel)
                     For i = 1 To element
-                        maxlength(i) = ylevel(i - 1)
+                        elposn(i) = ylevel(i - 1)
                     Next
 
                     st1 = 0 : st2 = 0
@@ -608,7 +608,7 @@ Module efflen
                             End If
                         Next
                         If st1 = st2 Then
-                            compcl(i + 1, 1) = 39.37 * Abs(MyAntenna.Geom.Wires(st1 - 1).X2 - MyAntenna.Geom.Wires(st2 - 1).X1) / 2
+                            compcl(i + 1, 1) = Metre2Inch * Abs(MyAntenna.Geom.Wires(st1 - 1).X2 - MyAntenna.Geom.Wires(st2 - 1).X1) / 2
                             If st1 = driveel Then NOEL1 = i + 1
 
                             ' 78.74 = 2 x 39.37, so a radius in metres becomes a diameter in
@@ -658,9 +658,9 @@ Module efflen
                             For j = 0 To compno(i + 1) - 1
                                 seg = compno(i + 1) - j
                                 If seg = 1 And nrows Mod 2 = 1 Then
-                                    compcl(i + 1, seg) = 39.37 * Abs(xarr(j + 1 - 1) - xarr(j + 1)) / 2
+                                    compcl(i + 1, seg) = Metre2Inch * Abs(xarr(j + 1 - 1) - xarr(j + 1)) / 2
                                 Else
-                                    compcl(i + 1, seg) = 39.37 * Abs(xarr(j + 1 - 1) - xarr(j + 1))
+                                    compcl(i + 1, seg) = Metre2Inch * Abs(xarr(j + 1 - 1) - xarr(j + 1))
                                 End If
                                 compcd(i + 1, seg) = 78.74 * MyAntenna.Geom.Wires(xposn(j) - 1).Rad
                             Next
@@ -669,14 +669,14 @@ Module efflen
                 End If
             End If
         End If
-        If etype > 0 Then   ' translatable
+        If numels > 0 Then   ' translatable
             ' Converts only when at least one pair of wires is joined end to end.
             If XContinuety Then
-                ReDim temp1(etype), dsgtemp(etype)
-                EFFLEN(etype, compcl, compcd, temp1, dsgtemp, compno)
+                ReDim ELT2(numels), ELR2(numels)
+                EFFLEN(numels, compcl, compcd, ELT2, ELR2, compno)
                 ' Only Ltype 5 loads are carried over, and ALoad is the last one found. If any has
                 ' WireNo 0, a single load stays on wire 0. Otherwise the last load is copied onto
-                ' every new wire 1..etype.
+                ' every new wire 1..numels.
                 For i = 1 To MyAntenna.NumLoads
                     If (MyAntenna.Loads(i - 1).Ltype = 5) Then
                         If (MyAntenna.Loads(i - 1).WireNo = 0) Then
@@ -693,11 +693,11 @@ Module efflen
                         MyAntenna.Loads(0) = ALoad
                         MyAntenna.Loads(0).WireNo = 0
                     Else
-                        MyAntenna.NumLoads = etype
-                        ' New Load(etype) has etype + 1 entries; NumLoads limits which ones are
+                        MyAntenna.NumLoads = numels
+                        ' New Load(numels) has numels + 1 entries; NumLoads limits which ones are
                         ' used.
-                        MyAntenna.Loads = New Load(etype) {} 'For non Tapered Antenna
-                        For i = 1 To etype
+                        MyAntenna.Loads = New Load(numels) {} 'For non Tapered Antenna
+                        For i = 1 To numels
                             MyAntenna.Loads(i - 1) = ALoad
                             MyAntenna.Loads(i - 1).WireNo = i
                         Next
@@ -706,26 +706,26 @@ Module efflen
                     MyAntenna.NumLoads = 0
                     MyAntenna.Loads = New Load(1) {} 'For non Tapered Antenna
                 End If
-                MyAntenna.Geom.NoWires = etype
+                MyAntenna.Geom.NoWires = numels
                 MyAntenna.Sources(0).WireNo = NOEL1
-                MyAntenna.Geom.Wires = New Wire(etype) {}
-                For j = 0 To etype - 1
+                MyAntenna.Geom.Wires = New Wire(numels) {}
+                For j = 0 To numels - 1
                     ' EFFLEN returns half-lengths in inches, so each new wire runs from minus to
                     ' plus the half-length in metres about X = 0, at the element's Y and the
                     ' original height.
-                    MyAntenna.Geom.Wires(j).X1 = -temp1(j + 1) / 39.37
-                    MyAntenna.Geom.Wires(j).X2 = temp1(j + 1) / 39.37
-                    MyAntenna.Geom.Wires(j).Y1 = maxlength(j + 1)
-                    MyAntenna.Geom.Wires(j).Y2 = maxlength(j + 1)
+                    MyAntenna.Geom.Wires(j).X1 = -ELT2(j + 1) / Metre2Inch
+                    MyAntenna.Geom.Wires(j).X2 = ELT2(j + 1) / Metre2Inch
+                    MyAntenna.Geom.Wires(j).Y1 = elposn(j + 1)
+                    MyAntenna.Geom.Wires(j).Y2 = elposn(j + 1)
                     MyAntenna.Geom.Wires(j).Z1 = height
                     MyAntenna.Geom.Wires(j).Z2 = height
-                    MyAntenna.Geom.Wires(j).Rad = dsgtemp(j + 1) / 78.74
+                    MyAntenna.Geom.Wires(j).Rad = ELR2(j + 1) / 78.74
                     MyAntenna.Geom.Wires(j).Ntag = j + 1
                     MyAntenna.Geom.Wires(j).Nsegs = 21
                 Next
                 autoseg(MyAntenna.Geom.Wires, MyAntenna.Geom.NoWires, MyAntenna.FrequencyM, False, 40)
                 MyAntenna.Geom.NoSegments = totalsegs()
-                MsgBox("New Antenna has " & CStr(etype.ToString("##0 Wires")))
+                MsgBox("New Antenna has " & numels.ToString("##0 Wires"))
             Else
                 MsgBox("Not suitable for conversion")
             End If
@@ -743,22 +743,22 @@ Module efflen
 
         Dim NOEL1 As Integer
 
-        Dim compcl(,), compcd(,), ELT2(), ELR2(), maxlength() As Double
+        Dim compcl(,), compcd(,), ELT2(), ELR2(), elposn() As Double
         Dim materialarray(), compno(), massegs() As Integer
-        Dim etype As Integer = 0
+        Dim numels As Integer = 0
         Dim NOCOMPS As Integer = 10
-        ReDim compcl(etype, NOCOMPS)
-        ReDim compcd(etype, NOCOMPS)
-        ReDim ELT2(etype)
-        ReDim ELR2(etype)
-        ReDim materialarray(etype)
-        ReDim compno(etype)
+        ReDim compcl(numels, NOCOMPS)
+        ReDim compcd(numels, NOCOMPS)
+        ReDim ELT2(numels)
+        ReDim ELR2(numels)
+        ReDim materialarray(numels)
+        ReDim compno(numels)
         Dim driveel As Integer = 0
         NOEL1 = 0
         Dim wiresOK, XContinuety As Boolean
         Dim height As Double = 0.0
-        ReDim maxlength(etype)
-        ReDim massegs(etype)
+        ReDim elposn(numels)
+        ReDim massegs(numels)
         XContinuety = False
         Dim pseudosegln As Double = 0.00001
         Dim i, j, st1, st2, swx, swz, n, nrows, seg As Integer
@@ -852,17 +852,17 @@ Module efflen
                             element = element + 1
                         End If
                     Next
-                    etype = element
-                    ReDim compcl(etype, 10)
-                    ReDim compcd(etype, 10)
-                    ReDim compno(etype)
-                    ReDim maxlength(etype)
-                    ReDim massegs(etype)
-                    ReDim materialarray(etype)
+                    numels = element
+                    ReDim compcl(numels, NOCOMPS)
+                    ReDim compcd(numels, NOCOMPS)
+                    ReDim compno(numels)
+                    ReDim elposn(numels)
+                    ReDim massegs(numels)
+                    ReDim materialarray(numels)
                     ReDim Preserve ylevel(element - 1)
                     Array.Sort(ylevel)
                     For i = 1 To element
-                        maxlength(i) = ylevel(i - 1)
+                        elposn(i) = ylevel(i - 1)
                     Next
 
                     st1 = 0 : st2 = 0
@@ -882,7 +882,7 @@ Module efflen
                         If st1 = st2 Then
                             ' For a single-wire element, stores half its length and its diameter,
                             ' both in inches.
-                            compcl(i + 1, 1) = 39.37 * Abs(MyAntenna.Geom.Wires(st1 - 1).X2 - MyAntenna.Geom.Wires(st2 - 1).X1) / 2
+                            compcl(i + 1, 1) = Metre2Inch * Abs(MyAntenna.Geom.Wires(st1 - 1).X2 - MyAntenna.Geom.Wires(st2 - 1).X1) / 2
                             compcd(i + 1, 1) = 78.74 * MyAntenna.Geom.Wires(st1 - 1).Rad
                             compno(i + 1) = 1
                             If st1 = driveel Then NOEL1 = i + 1
@@ -928,9 +928,9 @@ Module efflen
                             For j = 0 To compno(i + 1) - 1
                                 seg = compno(i + 1) - j
                                 If seg = 1 And nrows Mod 2 = 1 Then
-                                    compcl(i + 1, seg) = 39.37 * Abs(xarr(j + 1 - 1) - xarr(j + 1)) / 2
+                                    compcl(i + 1, seg) = Metre2Inch * Abs(xarr(j + 1 - 1) - xarr(j + 1)) / 2
                                 Else
-                                    compcl(i + 1, seg) = 39.37 * Abs(xarr(j + 1 - 1) - xarr(j + 1))
+                                    compcl(i + 1, seg) = Metre2Inch * Abs(xarr(j + 1 - 1) - xarr(j + 1))
                                 End If
 
                                 compcd(i + 1, seg) = 78.74 * MyAntenna.Geom.Wires(xposn(j) - 1).Rad
@@ -940,29 +940,29 @@ Module efflen
                 End If
             End If
         End If
-        If etype > 0 Then   ' translatable
-            MyYagi.Noel = etype
+        If numels > 0 Then   ' translatable
+            MyYagi.Noel = numels
             MyYagi.FREQ = MyAntenna.FrequencyM
-            ReDim MyYagi.Elem(etype)
+            ReDim MyYagi.Elem(numels)
             Dim hf As Double
             ' Positions are made relative to the smallest Y, the rearmost element, so that element
             ' sits at EPosn 0.
-            hf = maxlength(1)
-            For i = 1 To etype
-                maxlength(i) = maxlength(i) - hf
+            hf = elposn(1)
+            For i = 1 To numels
+                elposn(i) = elposn(i) - hf
             Next
 
             If XContinuety Then
-                ReDim ELT2(etype), ELR2(etype)
-                EFFLEN(etype, compcl, compcd, ELT2, ELR2, compno)
-                For j = 0 To etype - 1
+                ReDim ELT2(numels), ELR2(numels)
+                EFFLEN(numels, compcl, compcd, ELT2, ELR2, compno)
+                For j = 0 To numels - 1
                     With MyYagi.Elem(j)
                         ' Half-length in inches times 2, divided by 39.37, gives the full length
                         ' in metres. The diameter is only divided by 39.37. Example: radius 0.005
                         ' m gives 0.3937 in and EDiam 0.01 m.
-                        .ELength = CSng(2 * ELT2(j + 1) / 39.37)
-                        .EPosn = maxlength(j + 1)
-                        .EDiam = CSng(ELR2(j + 1) / 39.37)
+                        .ELength = CSng(2 * ELT2(j + 1) / Metre2Inch)
+                        .EPosn = elposn(j + 1)
+                        .EDiam = CSng(ELR2(j + 1) / Metre2Inch)
                         .EType = 0
                         .EMaterial = materialarray(j + 1)
                         .ESegs = massegs(j + 1)
@@ -977,13 +977,13 @@ Module efflen
                 Next j
                 ' NOEL1 is the 1-based element of the driven wire, found level by level.
                 MyYagi.Elem(NOEL1 - 1).Edrv = 1
-                MsgBox("Geometry converted to monotaper before saving with " & CStr(etype.ToString("##0 Wires")))
+                MsgBox("Geometry converted to monotaper before saving with " & numels.ToString("##0 Wires"))
             Else
-                For j = 0 To etype - 1
+                For j = 0 To numels - 1
                     With MyYagi.Elem(j)
-                        .ELength = 2 * compcl(j + 1, 1) / 39.37
-                        .EPosn = maxlength(j + 1)
-                        .EDiam = compcd(j + 1, 1) / 39.37
+                        .ELength = 2 * compcl(j + 1, 1) / Metre2Inch
+                        .EPosn = elposn(j + 1)
+                        .EDiam = compcd(j + 1, 1) / Metre2Inch
                         .EType = 0
                         .EMaterial = materialarray(j + 1)
                         .ESegs = massegs(j + 1)
