@@ -1,22 +1,22 @@
 Public Class MNForm
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NecInB.Click
+    Private Sub NecInB_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NecInB.Click
         updateenv()
         import.GoG()
         LoadValues()
     End Sub
-    Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ViewB.Click
+    Private Sub ViewB_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ViewB.Click
         updateenv()
         NECViewer.ShowDialog()
         ' Disposing the default instance lets the next access create a new form.
         NECViewer.Dispose()
     End Sub
-    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GeomB.Click
+    Private Sub GeomB_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GeomB.Click
         updateenv()
         WiresFM.ShowDialog()
         WiresFM.Dispose()
     End Sub
-    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MediaB.Click
+    Private Sub MediaB_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MediaB.Click
         updateenv()
         MediaFM.ShowDialog()
         MediaFM.Dispose()
@@ -182,16 +182,16 @@ Public Class MNForm
         MyAntenna.FrequencyM = FreqNUD.Value
     End Sub
 
-    Private Sub Button2_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
+    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
         AboutBox1.ShowDialog()
         AboutBox1.Dispose()
     End Sub
 
-    Private Sub Button1_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         Close()
     End Sub
 
-    Private Sub ezinBut_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ezinBut.Click
+    Private Sub ezinBut_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ezinBut.Click
         import.EZin()
         LoadValues()
 

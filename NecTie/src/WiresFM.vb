@@ -322,17 +322,17 @@ Public Class WiresFM
                             mywires(i).X1 = CDbl(Const1Nud.Value * mywires(i).Nsegs + Const2NUD.Value)
                             mywires(i).X2 = CDbl(Const1Nud.Value * mywires(i).Nsegs + Const2NUD.Value)
                         Case 1
-                            mywires(i).X1 = CDbl(Const1Nud.Value * mywires(i).X1 + Const2NUD.Value)
-                            mywires(i).X2 = CDbl(Const1Nud.Value * mywires(i).X2 + Const2NUD.Value)
+                            mywires(i).X1 = Const1Nud.Value * mywires(i).X1 + Const2NUD.Value
+                            mywires(i).X2 = Const1Nud.Value * mywires(i).X2 + Const2NUD.Value
                         Case 2
-                            mywires(i).X1 = CDbl(Const1Nud.Value * mywires(i).Y1 + Const2NUD.Value)
-                            mywires(i).X2 = CDbl(Const1Nud.Value * mywires(i).Y2 + Const2NUD.Value)
+                            mywires(i).X1 = Const1Nud.Value * mywires(i).Y1 + Const2NUD.Value
+                            mywires(i).X2 = Const1Nud.Value * mywires(i).Y2 + Const2NUD.Value
                         Case 3
-                            mywires(i).X1 = CDbl(Const1Nud.Value * mywires(i).Z1 + Const2NUD.Value)
-                            mywires(i).X2 = CDbl(Const1Nud.Value * mywires(i).Z2 + Const2NUD.Value)
+                            mywires(i).X1 = Const1Nud.Value * mywires(i).Z1 + Const2NUD.Value
+                            mywires(i).X2 = Const1Nud.Value * mywires(i).Z2 + Const2NUD.Value
                         Case 4
-                            mywires(i).X1 = CDbl(Const1Nud.Value * mywires(i).Rad + Const2NUD.Value)
-                            mywires(i).X2 = CDbl(Const1Nud.Value * mywires(i).Rad + Const2NUD.Value)
+                            mywires(i).X1 = Const1Nud.Value * mywires(i).Rad + Const2NUD.Value
+                            mywires(i).X2 = Const1Nud.Value * mywires(i).Rad + Const2NUD.Value
                     End Select
                 Case 2
                     Select Case Var2Combo.SelectedIndex
@@ -340,17 +340,17 @@ Public Class WiresFM
                             mywires(i).Y1 = CDbl(Const1Nud.Value * mywires(i).Nsegs + Const2NUD.Value)
                             mywires(i).Y2 = CDbl(Const1Nud.Value * mywires(i).Nsegs + Const2NUD.Value)
                         Case 1
-                            mywires(i).Y1 = CDbl(Const1Nud.Value * mywires(i).X1 + Const2NUD.Value)
-                            mywires(i).Y2 = CDbl(Const1Nud.Value * mywires(i).X2 + Const2NUD.Value)
+                            mywires(i).Y1 = Const1Nud.Value * mywires(i).X1 + Const2NUD.Value
+                            mywires(i).Y2 = Const1Nud.Value * mywires(i).X2 + Const2NUD.Value
                         Case 2
-                            mywires(i).Y1 = CDbl(Const1Nud.Value * mywires(i).Y1 + Const2NUD.Value)
-                            mywires(i).Y2 = CDbl(Const1Nud.Value * mywires(i).Y2 + Const2NUD.Value)
+                            mywires(i).Y1 = Const1Nud.Value * mywires(i).Y1 + Const2NUD.Value
+                            mywires(i).Y2 = Const1Nud.Value * mywires(i).Y2 + Const2NUD.Value
                         Case 3
-                            mywires(i).Y1 = CDbl(Const1Nud.Value * mywires(i).Z1 + Const2NUD.Value)
-                            mywires(i).Y2 = CDbl(Const1Nud.Value * mywires(i).Z2 + Const2NUD.Value)
+                            mywires(i).Y1 = Const1Nud.Value * mywires(i).Z1 + Const2NUD.Value
+                            mywires(i).Y2 = Const1Nud.Value * mywires(i).Z2 + Const2NUD.Value
                         Case 4
-                            mywires(i).Y1 = CDbl(Const1Nud.Value * mywires(i).Rad + Const2NUD.Value)
-                            mywires(i).Y2 = CDbl(Const1Nud.Value * mywires(i).Rad + Const2NUD.Value)
+                            mywires(i).Y1 = Const1Nud.Value * mywires(i).Rad + Const2NUD.Value
+                            mywires(i).Y2 = Const1Nud.Value * mywires(i).Rad + Const2NUD.Value
                     End Select
                 Case 3
                     Select Case Var2Combo.SelectedIndex
@@ -358,30 +358,30 @@ Public Class WiresFM
                             mywires(i).Z1 = CDbl(Const1Nud.Value * mywires(i).Nsegs + Const2NUD.Value)
                             mywires(i).Z2 = CDbl(Const1Nud.Value * mywires(i).Nsegs + Const2NUD.Value)
                         Case 1
-                            mywires(i).Z1 = CDbl(Const1Nud.Value * mywires(i).X1 + Const2NUD.Value)
-                            mywires(i).Z2 = CDbl(Const1Nud.Value * mywires(i).X2 + Const2NUD.Value)
+                            mywires(i).Z1 = Const1Nud.Value * mywires(i).X1 + Const2NUD.Value
+                            mywires(i).Z2 = Const1Nud.Value * mywires(i).X2 + Const2NUD.Value
                         Case 2
-                            mywires(i).Z1 = CDbl(Const1Nud.Value * mywires(i).Y1 + Const2NUD.Value)
-                            mywires(i).Z2 = CDbl(Const1Nud.Value * mywires(i).Y2 + Const2NUD.Value)
+                            mywires(i).Z1 = Const1Nud.Value * mywires(i).Y1 + Const2NUD.Value
+                            mywires(i).Z2 = Const1Nud.Value * mywires(i).Y2 + Const2NUD.Value
                         Case 3
-                            mywires(i).Z1 = CDbl(Const1Nud.Value * mywires(i).Z1 + Const2NUD.Value)
-                            mywires(i).Z2 = CDbl(Const1Nud.Value * mywires(i).Z2 + Const2NUD.Value)
+                            mywires(i).Z1 = Const1Nud.Value * mywires(i).Z1 + Const2NUD.Value
+                            mywires(i).Z2 = Const1Nud.Value * mywires(i).Z2 + Const2NUD.Value
                         Case 4
-                            mywires(i).Z1 = CDbl(Const1Nud.Value * mywires(i).Rad + Const2NUD.Value)
-                            mywires(i).Z2 = CDbl(Const1Nud.Value * mywires(i).Rad + Const2NUD.Value)
+                            mywires(i).Z1 = Const1Nud.Value * mywires(i).Rad + Const2NUD.Value
+                            mywires(i).Z2 = Const1Nud.Value * mywires(i).Rad + Const2NUD.Value
                     End Select
                 Case 4
                     Select Case Var2Combo.SelectedIndex
                         Case 0
                             mywires(i).Rad = CDbl(Const1Nud.Value * mywires(i).Nsegs + Const2NUD.Value)
                         Case 1
-                            mywires(i).Rad = CDbl(Const1Nud.Value * mywires(i).X1 + Const2NUD.Value)
+                            mywires(i).Rad = Const1Nud.Value * mywires(i).X1 + Const2NUD.Value
                         Case 2
-                            mywires(i).Rad = CDbl(Const1Nud.Value * mywires(i).Y1 + Const2NUD.Value)
+                            mywires(i).Rad = Const1Nud.Value * mywires(i).Y1 + Const2NUD.Value
                         Case 3
-                            mywires(i).Rad = CDbl(Const1Nud.Value * mywires(i).Z1 + Const2NUD.Value)
+                            mywires(i).Rad = Const1Nud.Value * mywires(i).Z1 + Const2NUD.Value
                         Case 4
-                            mywires(i).Rad = CDbl(Const1Nud.Value * mywires(i).Rad + Const2NUD.Value)
+                            mywires(i).Rad = Const1Nud.Value * mywires(i).Rad + Const2NUD.Value
                     End Select
                     ' The lower clamp equals RadNUD's Minimum, so updatelist can show the result.
                     If mywires(i).Rad < 0.0001 Then mywires(i).Rad = 0.0001

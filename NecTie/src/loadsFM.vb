@@ -57,7 +57,6 @@ Public Class loadsFM
 
     Private Sub loadsFM_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim lc As Integer
-        Dim j As Integer
         Dim l As Integer
         Dim i As Integer
         'Set up load list box
@@ -241,7 +240,6 @@ Public Class loadsFM
     ''' </summary>
     Private Sub LoadToBoxes(ByVal Lnum As Integer)
         Dim gnlnum As Integer                                                                       'There is a problem here- the spin boxes reference  the load NUMBER and the actual array uses the load number numbered from zero. Opening a LoadsFm again after deleting a load will reihitialise the array to consist of mynumloads and each time the spinbox plus one (for the reference box) leads to an addressing conflict. This is to deal with that 
-        Dim i As Integer
         gnlnum = Lnum - 1
         CommentTB.Text = myloads(gnlnum).Comment
         LoadNoNUD.Value = Lnum
@@ -295,7 +293,6 @@ Public Class loadsFM
     ''' </summary>
     Private Sub BoxesToLoad(ByVal Lnum As Integer)
         Dim gnlnum As Integer
-        Dim i As Integer
         gnlnum = Lnum - 1
         myloads(gnlnum).WireNo = WireNoNUD.Value
         myloads(gnlnum).Comment = CommentTB.Text
@@ -381,7 +378,7 @@ Public Class loadsFM
         Call updatelist()
     End Sub
 
-    Private Sub RealNUD_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles ResNUD.Leave
+    Private Sub ResNUD_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles ResNUD.Leave
         If myloads(curload).Ltype = 5 Then
             myloads(curload).Resistance = ResNUD.Value * 1000000
         Else
@@ -400,7 +397,7 @@ Public Class loadsFM
         Call updatelist()
     End Sub
 
-    Private Sub ImagNUD_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles ReaNUD.Leave
+    Private Sub ReaNUD_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles ReaNUD.Leave
         myloads(curload).Reactance = ReaNUD.Value
         Call updatelist()
     End Sub
