@@ -22,7 +22,7 @@ Module MNio
             AzIni = .AzIni : AzInc = .AzInc : AzNum = .AzNum
             AvgType = .AvgType
         End With
-        dBi = True : RadDist = 0 : Power = PWR_DSNG : FileName = ""
+        dBi = True : RadDist = 0 : Power = PWR : FileName = ""
     End Sub
 
     Sub NFRequest(ByRef Efield As Boolean, ByRef XIni As Double, ByRef XInc As Double, ByRef XNum As Integer,
@@ -34,6 +34,6 @@ Module MNio
             YIni = .YIni : YInc = .YInc : YNum = .YNum
             ZIni = .ZIni : ZInc = .ZInc : ZNum = .ZNum
         End With
-        Power = PWR_DSNG : FileName = ""
+        Power = PWR : FileName = ""
     End Sub
 End Module

@@ -7,7 +7,7 @@ Imports System.Numerics
 ''' Lengths in metres, frequency MyAntenna.FrequencyM in MHz, source voltages as peak values.
 ''' </summary>
 Module MNsolver
-    Public PWR_DSNG As Double = 0.0     ' total input power (W) of the last DoCurrents
+    Public PWR As Double = 0.0     ' total input power (W) of the last DoCurrents
 
     Private Const ETA As Double = 376.730313    ' impedance of free space (ohm)
     Private Const MU0 As Double = 0.000001256637061
@@ -16,7 +16,7 @@ Module MNsolver
     Private NW As Integer                ' number of wires
     Private FSF As Integer               ' -1 over ground, 1 in free space
     Private WLEN As Double, K As Double  ' wavelength and wave number
-    Private N_DINT_A(,) As Integer
+    Private WPULSE(,) As Integer
     Private SRCP() As Integer            ' pulse of each source
     Private CUR() As Complex             ' current on each pulse
     Private GRA() As Boolean, GRB() As Boolean    ' first / second half of the pulse is the ground image
@@ -35,16 +35,16 @@ Module MNsolver
             K = 2 * Math.PI / WLEN
             NW = .Geom.NoWires
             FSF = .Env.FreeSpaceFlag
-            ReDim N_DINT_A(NW, 2)
-            getPARRAY(.Geom.Wires, FSF, NW, N_DINT_A)
+            ReDim WPULSE(NW, 2)
+            getPARRAY(.Geom.Wires, FSF, NW, WPULSE)
             NP = 0
             For I = 1 To NW
-                NP = Math.Max(NP, Math.Max(N_DINT_A(I, 1), N_DINT_A(I, 2)))
+                NP = Math.Max(NP, Math.Max(WPULSE(I, 1), WPULSE(I, 2)))
             Next
             ReDim GRA(NP), GRB(NP), CUR(NP)
             For J = 1 To NP
-                GRA(J) = FSF = -1 And N_DSEG_A(J, 1) = -IS1(J)
-                GRB(J) = FSF = -1 And N_DSEG_A(J, 2) = -IS1(J)
+                GRA(J) = FSF = -1 And PCON(J, 1) = -IS1(J)
+                GRB(J) = FSF = -1 And PCON(J, 2) = -IS1(J)
             Next
             MNPrint("MININEC ANALYSIS")
             MNPrint("FREQUENCY (MHZ) = " & .FrequencyM.ToString("0.0000##") & "    WAVELENGTH (M) = " & WLEN.ToString("0.0000##"))
@@ -57,7 +57,7 @@ Module MNsolver
             For I = 1 To NW
                 With .Geom.Wires(I - 1)
                     MNPrint(I.ToString.PadLeft(5) & .Nsegs.ToString.PadLeft(6) & FN(.X1) & FN(.Y1) & FN(.Z1) & FN(.X2) & FN(.Y2) & FN(.Z2) & FN(.Rad) &
-                            "  " & N_DINT_A(I, 1).ToString & " TO " & N_DINT_A(I, 2).ToString)
+                            "  " & WPULSE(I, 1).ToString & " TO " & WPULSE(I, 2).ToString)
                 End With
             Next
             MNPrint("")
@@ -66,7 +66,7 @@ Module MNsolver
             For J = 1 To NP
                 I = J + 2 * IS1(J) - 1
                 MNPrint(J.ToString.PadLeft(5) & FN(X(I)) & FN(Y(I)) & FN(Z(I)) & IS1(J).ToString.PadLeft(6) &
-                        N_DSEG_A(J, 1).ToString.PadLeft(7) & N_DSEG_A(J, 2).ToString.PadLeft(7))
+                        PCON(J, 1).ToString.PadLeft(7) & PCON(J, 2).ToString.PadLeft(7))
             Next
             MNPrint("")
             If FSF = 1 Then
@@ -99,12 +99,12 @@ Module MNsolver
             Next
             MNPrint("")
         End With
-        PWR_DSNG = 0 : NumFPoints = 0
+        PWR = 0 : NumFPoints = 0
     End Sub
 
     ''' <summary>
     ''' Fills and solves the impedance matrix, prints the source data and the current on every
-    ''' pulse, sets PWR_DSNG and writes the currents file when asked.
+    ''' pulse, sets PWR and writes the currents file when asked.
     ''' </summary>
     Sub DoCurrents()
         Dim ZM(NP, NP) As Complex, V(NP) As Complex
@@ -133,7 +133,7 @@ Module MNsolver
                 If SRCP(I) >= 1 Then V(SRCP(I)) += Complex.FromPolarCoordinates(.Sources(I).Magn, .Sources(I).Phase * Math.PI / 180)
             Next
             CUR = CSolve(ZM, CType(V.Clone(), Complex()), NP)
-            PWR_DSNG = 0
+            PWR = 0
             MNPrint("SOURCE DATA")
             For I = 0 To .NumSources - 1
                 If SRCP(I) < 1 Then Continue For
@@ -141,14 +141,14 @@ Module MNsolver
                 Dim IS0 As Complex = CUR(SRCP(I))
                 Dim ZS0 As Complex = V(SRCP(I)) / IS0
                 Dim PS As Double = 0.5 * (VS * Complex.Conjugate(IS0)).Real
-                PWR_DSNG += PS
+                PWR += PS
                 MNPrint("PULSE " & SRCP(I).ToString & "      VOLTAGE = (" & FE(VS.Real) & " , " & FE(VS.Imaginary) & "J)")
                 MNPrint("            CURRENT = (" & FE(IS0.Real) & " , " & FE(IS0.Imaginary) & "J)")
                 MNPrint("            IMPEDANCE = (" & FE(ZS0.Real) & " , " & FE(ZS0.Imaginary) & "J)")
                 MNPrint("            ADMITTANCE = (" & FE((1 / ZS0).Real) & " , " & FE((1 / ZS0).Imaginary) & "J)")
                 MNPrint("            POWER = " & FE(PS) & " WATTS")
             Next
-            MNPrint("TOTAL POWER = " & FE(PWR_DSNG) & " WATTS")
+            MNPrint("TOTAL POWER = " & FE(PWR) & " WATTS")
             MNPrint("")
             MNPrint("CURRENT DATA")
             MNPrint("PULSE      REAL         IMAGINARY     MAGNITUDE     PHASE")
@@ -179,7 +179,7 @@ Module MNsolver
         FFRequest(ZeIni, ZeInc, ZeNum, AzIni, AzInc, AzNum, dBi, RadDist, Power, AvgType, FFN)
         Dim IZ As Integer, IA As Integer, NF As Integer = 0
         Dim ET As Complex, EP As Complex, GMAX As FieldPoint, AVG As Double = 0, SA As Double = 0
-        Dim SCL As Double = If(PWR_DSNG > 0, Math.Sqrt(Power / PWR_DSNG), 0)
+        Dim SCL As Double = If(PWR > 0, Math.Sqrt(Power / PWR), 0)
         Dim FNUM As Integer = 0
         NumFPoints = 0
         GMAX.Total = -1000
@@ -212,7 +212,7 @@ Module MNsolver
                 Else
                     FFVector(TH * Math.PI / 180, PH * Math.PI / 180, ET, EP)
                     If dBi Then
-                        Dim GF As Double = If(PWR_DSNG > 0, K * K * ETA / (8 * Math.PI * PWR_DSNG), 0)
+                        Dim GF As Double = If(PWR > 0, K * K * ETA / (8 * Math.PI * PWR), 0)
                         Dim GV As Double = GF * ET.Magnitude ^ 2, GH As Double = GF * EP.Magnitude ^ 2
                         FP.V = DB(GV) : FP.H = DB(GH) : FP.Total = DB(GV + GH)
                         AVG += (GV + GH) * SW
@@ -248,7 +248,7 @@ Module MNsolver
         Dim XIni As Double, XInc As Double, XNum As Integer, YIni As Double, YInc As Double, YNum As Integer
         Dim ZIni As Double, ZInc As Double, ZNum As Integer, Efield As Boolean, Power As Double, NFN As String = ""
         NFRequest(Efield, XIni, XInc, XNum, YIni, YInc, YNum, ZIni, ZInc, ZNum, Power, NFN)
-        Dim SCL As Double = If(PWR_DSNG > 0, Math.Sqrt(Power / PWR_DSNG), 0)
+        Dim SCL As Double = If(PWR > 0, Math.Sqrt(Power / PWR), 0)
         Dim D As Double = WLEN * 0.0001
         Dim DX() As Double = {0, D, -D, 0, 0, 0, 0}, DY() As Double = {0, 0, 0, D, -D, 0, 0}, DZ() As Double = {0, 0, 0, 0, 0, D, -D}
         Dim FNUM As Integer = 0
@@ -321,7 +321,7 @@ Module MNsolver
 
     ' Radius of the wire that half H (1 or 2) of pulse J lies on.
     Private Function HRAD(ByVal J As Integer, ByVal H As Integer) As Double
-        If N_DSEG_A(J, H) <> 0 Then Return RAD(Math.Abs(N_DSEG_A(J, H)))
+        If PCON(J, H) <> 0 Then Return RAD(Math.Abs(PCON(J, H)))
         Return RAD(IS1(J))
     End Function
 

@@ -39,7 +39,7 @@ Public Class RunFormTests
             Assert.InRange(Double.Parse(z.Groups(1).Value), 75, 92)
             Assert.InRange(Double.Parse(z.Groups(2).Value), 35, 60)
             Assert.Equal(10, File.ReadAllLines(cf).Length)
-            Assert.Equal(CDec(PWR_DSNG), f.FFPWRNUD.Value, 3)
+            Assert.Equal(CDec(PWR), f.FFPWRNUD.Value, 3)
 
             f.ZAInitNUD.Value = 0 : f.ZAIncNUD.Value = 10 : f.ZANumNUD.Value = 19
             f.AAInitNUD.Value = 0 : f.AAIncNUD.Value = 90 : f.AANumNUD.Value = 2

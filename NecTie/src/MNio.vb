@@ -21,7 +21,7 @@ Module MNio
             AzIni = .AAInitNUD.Value : AzInc = .AAIncNUD.Value : AzNum = .AANumNUD.Value
             dBi = .DBIRB.Checked
             RadDist = .FFRadDNUD.Value
-            If .FFUCPCB.Checked Then Power = PWR_DSNG Else Power = .FFPWRNUD.Value
+            If .FFUCPCB.Checked Then Power = PWR Else Power = .FFPWRNUD.Value
             AvgType = 0
             If .FFFileCB.Checked Then FileName = .FFFileTB.Text Else FileName = ""
         End With
@@ -35,7 +35,7 @@ Module MNio
             XIni = .XCOInitNUD.Value : XInc = .XCOIncrNUD.Value : XNum = .XCONumbNUD.Value
             YIni = .YCOInitNUD.Value : YInc = .YCOIncrNUD.Value : YNum = .YCONumbNUD.Value
             ZIni = .ZCOInitNUD.Value : ZInc = .ZCOIncrNUD.Value : ZNum = .ZCONumbNUD.Value
-            If .NFUCPCB.Checked Then Power = PWR_DSNG Else Power = .NFPWRNUD.Value
+            If .NFUCPCB.Checked Then Power = PWR Else Power = .NFPWRNUD.Value
             If .NFFileCB.Checked Then FileName = .NFFileTB.Text Else FileName = ""
         End With
     End Sub

@@ -3,31 +3,31 @@ Module MNroutines
     ' and segment length; per pulse the connections of its two ends and its wire; the points.
     Public RAD() As Double
     Public XS() As Double, YS() As Double, ZS() As Double, SI() As Double
-    Public N_DSEG_A(,) As Integer
+    Public PCON(,) As Integer
     Public IS1() As Integer
     Public X() As Double, Y() As Double, Z() As Double
     ''' <summary>
     ''' Returns the pulse number at ppos percent along wire wn, or -1 when there are no wires. wn
-    ''' counts from 1, matching the N_DINT_A rows. The pulse table is rebuilt on every call.
+    ''' counts from 1, matching the WPULSE rows. The pulse table is rebuilt on every call.
     ''' </summary>
     Public Function getPNUM(ByVal mw() As ZALLERA.Wire, ByVal fsf As Integer, ByVal NW As Integer, ByVal ppos As Double,
                             ByVal wn As Integer) As Integer
-        Dim N_DINT_A(,) As Integer
+        Dim WPULSE(,) As Integer
         Dim PNUM As Integer
-        ReDim N_DINT_A(NW, 2)
+        ReDim WPULSE(NW, 2)
         PNUM = -1
         If NW = 0 Then GoTo exitme
-        Call getPARRAY(mw, fsf, NW, N_DINT_A)
+        Call getPARRAY(mw, fsf, NW, WPULSE)
         ' A wire with one pulse, or whose last-pulse entry is 0, always maps to its first-pulse
         ' entry, whatever ppos is; a lone segment whose first-pulse entry is 0 maps to its last.
-        If N_DINT_A(wn, 2) = 0 Or N_DINT_A(wn, 2) - N_DINT_A(wn, 1) = 0 Then
-            PNUM = N_DINT_A(wn, 1)
-        ElseIf N_DINT_A(wn, 1) = 0 Then
-            PNUM = N_DINT_A(wn, 2)
+        If WPULSE(wn, 2) = 0 Or WPULSE(wn, 2) - WPULSE(wn, 1) = 0 Then
+            PNUM = WPULSE(wn, 1)
+        ElseIf WPULSE(wn, 1) = 0 Then
+            PNUM = WPULSE(wn, 2)
         Else
             ' Interpolates linearly between the first and last pulse and rounds with CInt. For
             ' example, pulses 5..15 at ppos 50 give 5 + CInt(500/100) = 10.
-            PNUM = N_DINT_A(wn, 1) + CInt(ppos * (N_DINT_A(wn, 2) - N_DINT_A(wn, 1)) / 100)
+            PNUM = WPULSE(wn, 1) + CInt(ppos * (WPULSE(wn, 2) - WPULSE(wn, 1)) / 100)
         End If
 exitme:
         getPNUM = PNUM
@@ -39,24 +39,24 @@ exitme:
     ''' </summary>
     Public Sub getWN_PPos(ByVal mw() As ZALLERA.Wire, ByVal fsf As Integer, ByVal NW As Integer, ByVal PNUM As Integer,
                           ByRef ppos As Double, ByRef wn As Integer)
-        Dim N_DINT_A(,) As Integer
-        ReDim N_DINT_A(NW, 2)
+        Dim WPULSE(,) As Integer
+        ReDim WPULSE(NW, 2)
         wn = -1 : ppos = -1
         If NW = 0 Then GoTo exitme
-        Call getPARRAY(mw, fsf, NW, N_DINT_A)
+        Call getPARRAY(mw, fsf, NW, WPULSE)
         For j As Integer = 1 To NW
-            If N_DINT_A(j, 2) = 0 Or N_DINT_A(j, 2) - N_DINT_A(j, 1) = 0 Then
-                If PNUM = N_DINT_A(j, 1) Then
+            If WPULSE(j, 2) = 0 Or WPULSE(j, 2) - WPULSE(j, 1) = 0 Then
+                If PNUM = WPULSE(j, 1) Then
                     wn = j : ppos = 100 : Exit For
                 End If
             Else
-                If PNUM >= N_DINT_A(j, 1) And PNUM <= N_DINT_A(j, 2) Then
+                If PNUM >= WPULSE(j, 1) And PNUM <= WPULSE(j, 2) Then
                     ' The position is rounded to a whole percent. For example, PNUM 8 on pulses
                     ' 5..15 gives CInt(300/10) = 30.
-                    wn = j : ppos = CInt(100 * (PNUM - N_DINT_A(j, 1)) / (N_DINT_A(j, 2) - N_DINT_A(j, 1)))
+                    wn = j : ppos = CInt(100 * (PNUM - WPULSE(j, 1)) / (WPULSE(j, 2) - WPULSE(j, 1)))
                     ' Position 0 means every pulse of the wire to a load, so the first pulse
                     ' takes a position that getPNUM still maps to it.
-                    If ppos = 0 Then ppos = 40 / (N_DINT_A(j, 2) - N_DINT_A(j, 1))
+                    If ppos = 0 Then ppos = 40 / (WPULSE(j, 2) - WPULSE(j, 1))
                     Exit For
                 End If
             End If
@@ -65,12 +65,12 @@ exitme:
     End Sub
 
     ''' <summary>
-    ''' Fills N_DINT_A rows 1..NW with the first (column 1) and last (column 2) pulse of each wire.
+    ''' Fills WPULSE rows 1..NW with the first (column 1) and last (column 2) pulse of each wire.
     ''' The arrays built alongside (radii, direction cosines, segment lengths, pulse connections
-    ''' N_DSEG_A, wire of each pulse IS1 and points X, Y, Z) are left in the module for the solver.
+    ''' PCON, wire of each pulse IS1 and points X, Y, Z) are left in the module for the solver.
     ''' </summary>
     Public Sub getPARRAY(ByVal mw() As ZALLERA.Wire, ByVal fsf As Integer, ByVal NW As Integer,
-                          ByRef N_DINT_A(,) As Integer)
+                          ByRef WPULSE(,) As Integer)
         Dim XXI() As Double, YYI() As Double, ZZI() As Double
         Dim MARK() As Integer
         Dim IPSEG(,) As Integer
@@ -90,7 +90,7 @@ exitme:
         ReDim RAD(nsp)
         ReDim XXI(nsp + M), YYI(nsp + M), ZZI(nsp + M), MARK(nsp), IPSEG(nsp, 2)
         ReDim XS(nsp), YS(nsp), ZS(nsp), SI(nsp)
-        ReDim N_DINT_A(nsp, 2), N_DSEG_A(M, 2), IS1(M)
+        ReDim WPULSE(nsp, 2), PCON(M, 2), IS1(M)
         ReDim X(M + 2 * NW)
         ReDim Y(M + 2 * NW)
         ReDim Z(M + 2 * NW)
@@ -193,11 +193,11 @@ P6:
             '	SET UP POINTERS TO LOCATE COORDINATES OF ENDPOINTS AND INSERTED
             '	PTS FROM DATA OF SINGLE SUBSECTION
             IP = JOLD + 1
-            N_DINT_A(I, 1) = IP
+            WPULSE(I, 1) = IP
             ' A lone segment with a free end stores 0 in that column. With both ends free, JOLD
             ' falls to IP-1, so the wire takes no pulse and the next wire starts at the same IP.
             If SEGS = 1.0 And IC1 = 0 Then
-                N_DINT_A(I, 1) = 0
+                WPULSE(I, 1) = 0
             End If
             ' A wire gets SEGS+1 pulses, minus one for each free end; a grounded end counts as
             ' joined. For example, SEGS 5 with both ends free takes pulses IP..IP+3.
@@ -208,19 +208,19 @@ P6:
             If IC2 = 0 Then
                 JOLD = JOLD - 1
             End If
-            N_DINT_A(I, 2) = JOLD
+            WPULSE(I, 2) = JOLD
             If SEGS = 1.0 And IC2 = 0 Then
-                N_DINT_A(I, 2) = 0
+                WPULSE(I, 2) = 0
             End If
             If JOLD >= IP Then
                 'CONNECTING SEGMENT IN THIS SUBSECTION
                 For J = IP To JOLD
-                    N_DSEG_A(J, 1) = I
-                    N_DSEG_A(J, 2) = I
+                    PCON(J, 1) = I
+                    PCON(J, 2) = I
                     IS1(J) = I
                 Next J
-                N_DSEG_A(IP, 1) = IC1
-                N_DSEG_A(JOLD, 2) = IC2
+                PCON(IP, 1) = IC1
+                PCON(JOLD, 2) = IC2
                 ' Each wire's points start at IP+2*(I-1) and use its pulse count plus two slots,
                 ' ending at JOLD+2*I. The next wire's block therefore starts right after, with no
                 ' gap.
@@ -229,13 +229,13 @@ P6:
                 X(JSAVE) = X1 '	SAVE ONE ENDPOINT
                 Y(JSAVE) = Y1
                 Z(JSAVE) = Z1
-                If N_DSEG_A(IP, 1) <> 0 Then
+                If PCON(IP, 1) <> 0 Then
                     'THIS SEGMENT CONNECTS TO A PRIOR SEGMENT
-                    IPP = Math.Abs(N_DSEG_A(IP, 1))
-                    SS = Math.Sign(N_DSEG_A(IP, 1)) * SI(IPP) '	TRANSF PT CON SEG OF LENGTH SI(IPP)
+                    IPP = Math.Abs(PCON(IP, 1))
+                    SS = Math.Sign(PCON(IP, 1)) * SI(IPP) '	TRANSF PT CON SEG OF LENGTH SI(IPP)
                     X(JSAVE) = X(JSAVE) - SS * XS(IPP) '	BACKUP 1 SEG. LENGTH
                     Y(JSAVE) = Y(JSAVE) - SS * YS(IPP)
-                    If N_DSEG_A(IP, 1) = -I Then SS = -SS '	IF CON SEG REVERSED
+                    If PCON(IP, 1) = -I Then SS = -SS '	IF CON SEG REVERSED
                     Z(JSAVE) = Z(JSAVE) - SS * ZS(IPP)
                     I1 = I1 + 1
                 End If
@@ -248,13 +248,13 @@ P6:
                     Z(J) = Z1 + NPEND * ZS1 / SEGS
                 Next J
                 '	THIS SEGMENT CONNECTS TO A CON.SEG WHICH MUST BE TRANSFORMED
-                If N_DSEG_A(JOLD, 2) <> 0 Then
-                    IPP = Math.Abs(N_DSEG_A(JOLD, 2))
-                    SS = Math.Sign(N_DSEG_A(JOLD, 2)) * SI(IPP) '	TRANSPT CON SEG OF LENGTH SI(IPP)
+                If PCON(JOLD, 2) <> 0 Then
+                    IPP = Math.Abs(PCON(JOLD, 2))
+                    SS = Math.Sign(PCON(JOLD, 2)) * SI(IPP) '	TRANSPT CON SEG OF LENGTH SI(IPP)
                     I1 = NREP - 1
                     X(NREP) = X(I1) + SS * XS(IPP) '	TRANSLATE CON SEG PER SS OF LENGTH SI
                     Y(NREP) = Y(I1) + SS * YS(IPP) '	FROM 1ST CONNECTING POINT
-                    If I = -N_DSEG_A(JOLD, 2) Then SS = -SS '	IF SEG REVERSED TRANSLT NEG DIRECTN
+                    If I = -PCON(JOLD, 2) Then SS = -SS '	IF SEG REVERSED TRANSLT NEG DIRECTN
                     Z(NREP) = Z(I1) + SS * ZS(IPP)
                 End If
             Else

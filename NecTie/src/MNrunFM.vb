@@ -69,10 +69,10 @@ Public Class MNrunFM
     Private Sub CalcB_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CalcB.Click
         Cursor.Current = Cursors.WaitCursor
         DoCurrents()
-        ' Setting Value outside 0 to 10000 throws, so PWR_DSNG must be within that range. Copying
+        ' Setting Value outside 0 to 10000 throws, so PWR must be within that range. Copying
         ' it in makes the manual power start from the calculated value.
-        NFPWRNUD.Value = PWR_DSNG
-        FFPWRNUD.Value = PWR_DSNG
+        NFPWRNUD.Value = PWR
+        FFPWRNUD.Value = PWR
         Cursor.Current = Cursors.Default
     End Sub
 
@@ -276,14 +276,10 @@ Public Class MNrunFM
 
     Private Sub plotit(ByVal fld() As FieldPoint)
 
-        Dim theta As Double
-        Dim phi As Double
         Dim mp As FieldPoint
         mp = getmax(fld)
         Dim tvals() As Double
         Dim pvals() As Double
-        Dim TArr() As PolarPoint
-        Dim PArr() As PolarPoint
         tvals = getTvals(fld)
         pvals = getPvals(fld)
      
@@ -363,9 +359,7 @@ Public Class MNrunFM
 
 
     Private Function getTvals(ByVal fld() As FieldPoint) As Double()
-        Dim theta As Integer = 0
         Dim i As Integer
-        Dim x() As Double
         Dim tmp(UBound(fld)) As Double
         For i = 0 To UBound(fld)
             tmp(i) = fld(i).Theta
@@ -374,16 +368,12 @@ Public Class MNrunFM
 
         ' Distinct keeps first-seen order and compares doubles exactly. Thetas 0, 10, 0, 10 give
         ' {0, 10}.
-        x = tmp.Distinct().ToArray()
-
-        getTvals = x
+        getTvals = tmp.Distinct().ToArray()
 
     End Function
 
     Private Function getPvals(ByVal fld() As FieldPoint) As Double()
-        Dim phi As Integer = 0
         Dim i As Integer
-        Dim x As Double()
         Dim tmp(UBound(fld)) As Double
         For i = 0 To UBound(fld)
             tmp(i) = fld(i).Phi
@@ -391,8 +381,7 @@ Public Class MNrunFM
         Next
 
         ' Same rule as getTvals: exact equality, first-seen order.
-        x = tmp.Distinct().ToArray()
-        getPvals = x
+        getPvals = tmp.Distinct().ToArray()
        
     End Function
 

@@ -245,7 +245,6 @@ Partial Public Class PolarPlot
         Dim mystring, currtext As String
         Dim myrad As Single
         Dim mySize As New SizeF(0, 0)
-        Dim myr As Single
         Dim radius As Single  'final radius of my disk
         Dim tval As Single, tvalinc As Single
 
@@ -255,7 +254,6 @@ Partial Public Class PolarPlot
         'number of divisions on radial (i.e. -3dB)
 
         tvalinc = SLFloor / majRdiv
-        myr = 180 / majTdiv
 
         'radius of the plot
         radius = CSng(myarea.Width / 2)

@@ -53,7 +53,7 @@ Public Class genplot
 
         ' 0 shows dBd by taking 2.15 off MaxGain; any other value shows MaxGain as dBi.
         If (gainopt = 0) Then
-            MyLine = "Gain Relative to Maximum Gain of " + Format(MaxGain - 2.15!, "#0.##") + "dBd at " _
+            MyLine = "Gain Relative to Maximum Gain of " + Format(MaxGain - dBi2dBd, "#0.##") + "dBd at " _
         + Format(MGTheta, "##0.#") + " , " + Format(MGPhi, "##0.#") + " Degrees"
         Else
             MyLine = "Gain Relative to Maximum Gain of " + Format(MaxGain, "#0.##") + "dBi at " _
@@ -102,14 +102,13 @@ Public Class genplot
         Dim g As Graphics
         g = e.Graphics
 
-        'Starting point
-        Dim Startx As Integer, Starty As Integer
+        Dim xsize As Integer, ysize As Integer
 
         Dim MyFont As New Font("Arial", 12)
 
         Dim mywidth As Integer, myheight As Integer
 
-        Dim pagesize As Size, leftedge As Integer, topedge As Integer
+        Dim leftedge As Integer, topedge As Integer
         Dim MyFont2 As New Font("Arial", 10)
         Dim MyLine As String = ""
 
@@ -140,14 +139,14 @@ Public Class genplot
         ypos = ypos + txtsize.Height + 1
         ' With an 850-wide page and 100 margins, mywidth is 650 and each plot is 305, filling 610
         ' and leaving 40.
-        Startx = CInt((mywidth / 2) - 20)
-        Starty = Startx
-        PPlot1.Paintme(g, ypos, leftedge, Startx, Starty)
-        PPlot2.Paintme(g, ypos, leftedge + Starty, Startx, Starty)
-        ypos = ypos + Startx
+        xsize = CInt((mywidth / 2) - 20)
+        ysize = xsize
+        PPlot1.Paintme(g, ypos, leftedge, xsize, ysize)
+        PPlot2.Paintme(g, ypos, leftedge + ysize, xsize, ysize)
+        ypos = ypos + xsize
 
         If (gainopt = 0) Then
-            MyLine = "Gain Relative to Maximum Gain of " + Format(MaxGain - 2.15!, "#0.##") + "dBd at " _
+            MyLine = "Gain Relative to Maximum Gain of " + Format(MaxGain - dBi2dBd, "#0.##") + "dBd at " _
         + Format(MGTheta, "##0.#") + " , " + Format(MGPhi, "##0.#") + " Degrees"
         Else
             MyLine = "Gain Relative to Maximum Gain of " + Format(MaxGain, "#0.##") + "dBi at " _
@@ -186,7 +185,7 @@ Public Class genplot
         ypos = ypos + xsize
 
         If (gainopt = 0) Then
-            MyLine = "Gain Relative to Maximum Gain of " + Format(MaxGain - 2.15!, "#0.##") + "dBd at " _
+            MyLine = "Gain Relative to Maximum Gain of " + Format(MaxGain - dBi2dBd, "#0.##") + "dBd at " _
         + Format(MGTheta, "##0.#") + " , " + Format(MGPhi, "##0.#") + " Degrees"
         Else
             MyLine = "Gain Relative to Maximum Gain of " + Format(MaxGain, "#0.##") + "dBi at " _
