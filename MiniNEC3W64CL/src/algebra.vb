@@ -134,17 +134,14 @@ Module algebra
     End Function
 
     Function parsestring(ByRef instring As String, ByVal dels As String) As String()
-        Dim parseout() As String
         Dim spar() As Char
 
         spar = dels.ToCharArray
-        parseout = instring.Split(spar, StringSplitOptions.RemoveEmptyEntries)
-        Return parseout
+        Return instring.Split(spar, StringSplitOptions.RemoveEmptyEntries)
 
     End Function
 
     Function StripComment(ByVal stin As String) As String
-        Dim SComment As String
         Dim j As Integer
         Dim cchr As Char()
         cchr = ";{!'".ToCharArray
@@ -176,14 +173,12 @@ Module algebra
                         Return StripComment(stin, ";{!")
                     End If
                 End If
-                SComment = stin.Substring(0, j)
-                Return SComment
+                Return stin.Substring(0, j)
         End Select
 
     End Function
 
     Function GetComment(ByVal stin As String) As String
-        Dim SComment As String
         Dim j As Integer
         Dim cchr As Char()
         cchr = ";{!'".ToCharArray
@@ -213,14 +208,12 @@ Module algebra
                         Return If(j = -1 Or j = Len(stin) - 1, "", stin.Substring(j + 1))
                     End If
                 End If
-                SComment = stin.Substring(j + 1)
-                Return SComment
+                Return stin.Substring(j + 1)
         End Select
 
     End Function
 
     Function StripComment(ByVal stin As String, ByVal ComStr As String) As String
-        Dim SComment As String
         Dim j As Integer
         Dim cchr As Char()
         cchr = ComStr.ToCharArray
@@ -243,8 +236,7 @@ Module algebra
                 If stin(j) = "'"c Then Return stin
                 Return stin.Substring(0, j)
             Case Else
-                SComment = stin.Substring(0, j)
-                Return SComment
+                Return stin.Substring(0, j)
         End Select
 
     End Function
@@ -351,9 +343,7 @@ Module algebra
     End Function
 
     Function IsFn(ByVal stin As String) As Boolean
-        Dim cstin As String
-        cstin = stin.ToLower
-        Select Case cstin
+        Select Case stin.ToLower
             Case "cos", "sin", "sqr"
                 IsFn = True
             Case Else
@@ -408,7 +398,7 @@ Module algebra
     ''' </summary>
     Function GetVal(ByVal stin As String) As Double
         Dim nstart As Integer
-        Dim nunit As Integer
+        Dim slen As Integer
         Dim tchar As String
         If stin.Substring(0, 1) = "#" Then
             ' Wire gauge: #36 gives 0.0001278, and every 39 gauges lower multiplies that by 92. It
@@ -416,8 +406,8 @@ Module algebra
             GetVal = 0.0001278 * 92 ^ ((36 - CDbl(stin.Substring(1))) / 39) / scalefactor
         Else
             nstart = Len(stin)
-            nunit = Len(stin)
-            For j = nunit - 1 To 0 Step -1
+            slen = Len(stin)
+            For j = slen - 1 To 0 Step -1
                 tchar = stin.Substring(j, 1)
                 If (tchar >= "0" AndAlso tchar <= "9") OrElse tchar = "." Then
                     nstart = j + 1
@@ -425,7 +415,7 @@ Module algebra
                 End If
             Next
 
-            If nstart = nunit Then      'No units
+            If nstart = slen Then      'No units
                 Return Val(stin)
             End If
             Select Case stin.Substring(nstart).ToLower
@@ -727,7 +717,6 @@ Module algebra
         Dim temps As String
         Dim tidx As Integer
         Dim pidx As Integer
-        Dim tstring As String
         temps = SpaceIt(stin)
         While temps.Contains(")")
             tidx = temps.IndexOf(")")
@@ -747,8 +736,7 @@ Module algebra
             End If
         End While
         If temps.Contains("(") Then RaiseError("Unmatched Brackets")
-        tstring = reducestr(temps)
-        Return convnum(tstring)
+        Return convnum(reducestr(temps))
     End Function
 
 End Module

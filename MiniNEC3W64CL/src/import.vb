@@ -103,8 +103,7 @@ Module import
 							' The file is read in one pass, so a symbol is only known to cards
 							' after its SY line.
 							Case "SY" 'parse equations into vars, put this first and require SY defs before use.
-								Dim tempy = ftemps.Substring(2)
-								chopstr = parsestring(tempy, ",")
+								chopstr = parsestring(ftemps.Substring(2), ",")
 								For i = 0 To UBound(chopstr)
 									AddVar(getLHS(chopstr(i)), Eval(getRHS(chopstr(i))))
 								Next
@@ -406,19 +405,19 @@ Module import
 										ReDim .Loads(.NumLoads).SCoeffs(0)
 										Dim DielPerm As Double = convnum(chopstr(5))
 										Dim OutRad As Double = convnum(chopstr(6))
-										Dim SourceIdx As Double
+										Dim InnerR As Double
 										If wirno < 0 Then
-											SourceIdx = MyAntenna.Geom.Wires(0).Rad
+											InnerR = MyAntenna.Geom.Wires(0).Rad
 										Else
-											SourceIdx = MyAntenna.Geom.Wires(wirno).Rad
+											InnerR = MyAntenna.Geom.Wires(wirno).Rad
 										End If
 										' The load is kept only when the outer radius exceeds the
 										' wire radius. Both are still in file units here because
 										' GS scaling comes later, so their ratio is unaffected.
 										' Otherwise the slot is not consumed and the next LD card
 										' reuses it.
-										If OutRad > SourceIdx Then
-											.Loads(.NumLoads).Inductance = 0.0000002 * (DielPerm * OutRad / SourceIdx) ^ (1 / 12) * (1 - 1 / DielPerm) * Math.Log(OutRad / SourceIdx)
+										If OutRad > InnerR Then
+											.Loads(.NumLoads).Inductance = 0.0000002 * (DielPerm * OutRad / InnerR) ^ (1 / 12) * (1 - 1 / DielPerm) * Math.Log(OutRad / InnerR)
 											.Loads(.NumLoads).Resistance = 0
 											.Loads(.NumLoads).Capacitance = 0
 											.Loads(.NumLoads).Comment &= "Converted from LD7 with Diel = " & DielPerm.ToString & "  and Outer Radius = " & OutRad.ToString

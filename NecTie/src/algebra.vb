@@ -19,7 +19,7 @@ Module algebra
     ''' <summary>
     ''' Reference frequency in MHz for the "w" units. This default makes one wavelength 1 m.
     ''' </summary>
-    Public FrefM As Double = 299.792458
+    Public FrefM As Double = SoL
 
     ''' <summary>
     ''' Throw specific exception
@@ -542,7 +542,7 @@ Module algebra
         'grab units label
         If i = j Then
             'no units 
-            GetVal = CDbl(Val(stin))
+            GetVal = Val(stin)
         Else
             'strip out units label
             ul = stin.Substring(i).ToLower
@@ -552,36 +552,36 @@ Module algebra
                 Case "'", "ft"
                     ' 39.37 inches per metre, so 10 ft gives 120 / 39.37, about 3.048 m, before
                     ' scaling.
-                    GetVal = (12 * CDbl(Val(stin.Substring(0, i))) / 39.37)
+                    GetVal = (12 * Val(stin.Substring(0, i)) / Metre2Inch)
                     GetVal /= scalefactor
                 Case "in", Chr(34) 'Chr(34) = "
-                    GetVal = (CDbl(Val(stin.Substring(0, i))) / 39.37)
+                    GetVal = (Val(stin.Substring(0, i)) / Metre2Inch)
                     GetVal /= scalefactor
                 Case "m"
-                    GetVal = CDbl(Val(stin.Substring(0, i)))
+                    GetVal = Val(stin.Substring(0, i))
                     GetVal /= scalefactor
                 Case "cm"
-                    GetVal = CDbl(Val(stin.Substring(0, i))) / 100
+                    GetVal = Val(stin.Substring(0, i)) / 100
                     GetVal /= scalefactor
                 Case "mm"
-                    GetVal = CDbl(Val(stin.Substring(0, i))) / 1000
+                    GetVal = Val(stin.Substring(0, i)) / 1000
                     GetVal /= scalefactor
                 Case "w" 'convert wavelengths at frequency FrefM (MHz) to length
                     ' Length in metres of the given number of wavelengths at FrefM MHz. With the
                     ' default FrefM of 299.792458, "1w" is exactly 1 m.
-                    GetVal = (299.792458 * CDbl(Val(stin.Substring(0, i)))) / FrefM
+                    GetVal = (SoL * Val(stin.Substring(0, i))) / FrefM
                     GetVal /= scalefactor
                 ' Capacitance and inductance are not lengths, so these cases are never divided by
                 ' scalefactor.
                 Case "pf"
-                    GetVal = (CDbl(Val(stin.Substring(0, i))) * (10 ^ -12))
+                    GetVal = (Val(stin.Substring(0, i)) * (10 ^ -12))
                 Case "nf", "nh"
-                    GetVal = (CDbl(Val(stin.Substring(0, i))) * (10 ^ -9))
+                    GetVal = (Val(stin.Substring(0, i)) * (10 ^ -9))
                 Case "uf", "uh"
-                    GetVal = (CDbl(Val(stin.Substring(0, i))) * (10 ^ -6))
+                    GetVal = (Val(stin.Substring(0, i)) * (10 ^ -6))
                 ' An unknown units label is dropped, and the number is used unscaled.
                 Case Else
-                    GetVal = CDbl(Val(stin.Substring(0, i)))
+                    GetVal = Val(stin.Substring(0, i))
             End Select
         End If
 
