@@ -31,7 +31,7 @@ Module import
         End If
         Return rtrn
     End Function
-    Public Sub GoG()
+    Public Sub NECin()
         Dim myfn As String = ""
         gotdata = False
         myfn = GetFileToOpen("Choose NEC File", "NEC files (*.nec)|*.nec|All files (*.*)|*.*")
@@ -84,7 +84,7 @@ Module import
         End If
     End Sub
     '-----------------
-    Public Sub ExpGo()
+    Public Sub ExpNEC()
         Dim myfn As String = ""
         myfn = GetFileToSave("Select File", "NEC(*.nec)|*.nec")
         If myfn = "" Then

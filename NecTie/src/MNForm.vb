@@ -2,7 +2,7 @@ Public Class MNForm
 
     Private Sub NecInB_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NecInB.Click
         updateenv()
-        import.GoG()
+        import.NECin()
         LoadValues()
     End Sub
     Private Sub ViewB_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ViewB.Click
@@ -29,7 +29,7 @@ Public Class MNForm
         If MyAntenna.Geom.NoWires <> 0 Then
             ' FrequencyM must lie within FreqNUD's range of 0.01 to 20000, or NumericUpDown
             ' throws. The 0 left by an import without a frequency takes the 299.792458 MHz default.
-            If MyAntenna.FrequencyM = 0 Then MyAntenna.FrequencyM = 299.792458
+            If MyAntenna.FrequencyM = 0 Then MyAntenna.FrequencyM = SoL
             FreqNUD.Value = MyAntenna.FrequencyM
             If MyAntenna.NumComments > 0 Then
                 CommentsTB.Text = MyAntenna.Comments(0)
@@ -57,7 +57,7 @@ Public Class MNForm
 
             ' 299.792458 MHz gives a wavelength of 1 m.
             FreqNUD.Value = 299.792458D
-            MyAntenna.FrequencyM = 299.792458
+            MyAntenna.FrequencyM = SoL
             MyAntenna.Env.FreeSpaceFlag = 1
             FSRB.Checked = True
             MyAntenna.Geom.NoWires = 0
@@ -154,7 +154,7 @@ Public Class MNForm
 
     Private Sub ExpNECB_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExpNECB.Click
         updateenv()
-        import.ExpGo()
+        import.ExpNEC()
     End Sub
 
     Private Sub ExYC6B_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExYC6B.Click
