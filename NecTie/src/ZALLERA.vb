@@ -32,7 +32,6 @@ Module ZALLERA
         Dim Phase As Double
         ' Phase of voltage source
     End Structure
-    'Stores information from FR and LF cards
     Structure Media
         Dim RDC As Double
         Dim Cond As Double

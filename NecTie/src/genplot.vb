@@ -14,7 +14,7 @@ Public Class genplot
 
     Public Freq As Single = 1.0
 
-    Public gainopt As Integer = 1  'dBd
+    Public gainopt As Integer = 1  'dBi; 0 gives dBd
 
 
     Public Heading As String = "Set the Heading"
